@@ -1,0 +1,4 @@
+Partial Class FrmMakeIndexXML
+    Inherits System.Windows.Forms.Form
+
+End Class
