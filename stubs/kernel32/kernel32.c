@@ -35,6 +35,35 @@ static FILE *open_file(const char *file, const char *mode)
     return fopen(path, mode);
 }
 
+/*
+ * Mono hands each string of a VB Declare in as a UTF-8 copy and reads it back after the call with
+ * as many bytes as the string has characters, which fails on a partial character. Once a string
+ * has been used, its first bytes are made whole characters, padded with spaces, so that reading
+ * back succeeds; the caller's copies are not used again.
+ */
+static void fit_for_copy_back(const char *str)
+{
+    char *s = (char *)str;
+    size_t chars = 0, len, keep = 0, i;
+    if (s == NULL)
+        return;
+    len = strlen(s);
+    for (i = 0; i < len; i++) {
+        unsigned char c = (unsigned char)s[i];
+        if ((c & 0xC0) != 0x80)
+            chars += c >= 0xF0 ? 2 : 1;
+    }
+    for (i = 0; i < len && i < chars; ) {
+        unsigned char c = (unsigned char)s[i];
+        size_t n = c < 0x80 ? 1 : c < 0xE0 ? 2 : c < 0xF0 ? 3 : 4;
+        if (i + n > chars)
+            break;
+        i += n;
+        keep = i;
+    }
+    memset(s + keep, ' ', chars - keep);
+}
+
 /* Is this line "[section]"? Returns the trimmed section name in place, or NULL. */
 static char *section_of(char *line)
 {
@@ -99,15 +128,23 @@ unsigned int GetPrivateProfileStringA(const char *app, const char *key, const ch
         len = size - 1;
     memcpy(buf, value, len);
     buf[len] = '\0';
+    fit_for_copy_back(app);
+    fit_for_copy_back(key);
+    fit_for_copy_back(def);
+    fit_for_copy_back(file);
     return (unsigned int)len;
 }
 
 unsigned int GetPrivateProfileIntA(const char *app, const char *key, int def, const char *file)
 {
     char value[LINE_MAX_LEN];
-    if (!find_value(app, key, file, value, sizeof value))
-        return (unsigned int)def;
-    return (unsigned int)strtol(value, NULL, 10);
+    unsigned int ret = (unsigned int)def;
+    if (find_value(app, key, file, value, sizeof value))
+        ret = (unsigned int)strtol(value, NULL, 10);
+    fit_for_copy_back(app);
+    fit_for_copy_back(key);
+    fit_for_copy_back(file);
+    return ret;
 }
 
 int WritePrivateProfileStringA(const char *app, const char *key, const char *str, const char *file)
@@ -150,12 +187,14 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *str
         EMIT(key); EMIT("="); EMIT(str); EMIT("\r\n");
     }
     out = open_file(file, "w");
-    if (out == NULL) {
-        free(text);
-        return 0;
+    if (out != NULL) {
+        fputs(text, out);
+        fclose(out);
     }
-    fputs(text, out);
-    fclose(out);
     free(text);
-    return 1;
+    fit_for_copy_back(app);
+    fit_for_copy_back(key);
+    fit_for_copy_back(str);
+    fit_for_copy_back(file);
+    return out != NULL;
 }
