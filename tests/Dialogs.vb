@@ -1,0 +1,49 @@
+''' <summary>
+''' Answers the dialogs that a job opens, as a user would click them: each message box, folder or
+''' file dialog in turn gets the next answer (OK once the answers run out), and its text is kept.
+''' When the main window opens, OnMainWindow runs in it; the window is then closed as 初期画面
+''' closes it, unless OnMainWindow did that itself.
+''' </summary>
+Friend Class Dialogs
+    Implements IDisposable
+
+    Private ReadOnly _answers As Queue(Of DialogResult)
+    Private ReadOnly _answered As New HashSet(Of Form)
+    Private WithEvents _timer As New Timer With {.Interval = 50}
+    Private _mainWindowDone As Boolean
+    Public ReadOnly Messages As New List(Of String)
+    Public OnMainWindow As Action
+
+    Public Sub New(ParamArray answers() As DialogResult)
+        _answers = New Queue(Of DialogResult)(answers)
+        _timer.Start()
+    End Sub
+
+    Private Sub Answer() Handles _timer.Tick
+        For Each frm As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
+            If frm.Visible AndAlso frm.Modal AndAlso frm.GetType().Assembly Is GetType(Form).Assembly AndAlso _answered.Add(frm) Then
+                Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
+                frm.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
+                Return
+            End If
+        Next
+        If Not _mainWindowDone AndAlso MDIParentForm.Visible AndAlso ChildL1.Visible Then
+            _mainWindowDone = True
+            ' Posted, so that this tick ends and the timer goes on answering the dialogs it opens.
+            MDIParentForm.BeginInvoke(New MethodInvoker(AddressOf InMainWindow))
+        End If
+    End Sub
+
+    Private Sub InMainWindow()
+        If OnMainWindow IsNot Nothing Then OnMainWindow()
+        If MDIParentForm.Visible Then
+            IsCloseMDI = True
+            MDIParentForm.Close()
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Stop()
+    End Sub
+End Class
