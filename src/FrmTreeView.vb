@@ -431,7 +431,8 @@ Public Class FrmTreeView
     Private Sub cmdTrash_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTrash.Click
         ' Nothing happens when the trash folder does not exist.
         If System.IO.Directory.Exists(GetAppTrashFolderPath()) Then
-            Call System.Diagnostics.Process.Start("EXPLORER.EXE", "/e," & GetAppTrashFolderPath())
+            ' Quoted, or Mono's argument parsing drops the backslash before ゴミ箱.
+            Call System.Diagnostics.Process.Start("EXPLORER.EXE", "/e,""" & GetAppTrashFolderPath() & """")
         End If
 
     End Sub

@@ -1,0 +1,140 @@
+Imports System.Drawing
+
+''' <summary>
+''' The main window's navigation (J10, J15) and the folder screens (J16, J17), with the file checks
+''' they rest on.
+''' </summary>
+Public Class FolderTests
+    Private Shared ReadOnly OnColor As Color = Color.FromArgb(240, 192, 96)
+
+    Private Shared Sub Drop(ByVal grid As DataGridView, ByVal ParamArray paths() As String)
+        Dim data As New DataObject(DataFormats.FileDrop, paths)
+        GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(grid, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+    End Sub
+
+    Private Shared Sub ClickCell(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+            Invoke(grid, {New DataGridViewCellEventArgs(column, row)})
+    End Sub
+
+    Private Shared Function Names(ByVal grid As DataGridView) As String()
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataGridViewRow)(grid.Rows), Function(r) CStr(r.Cells(2).Value)))
+    End Function
+
+    ''' <summary>A delivery folder opened in direct mode, without the main window.</summary>
+    Private Shared Function OpenDirect(ByVal root As String) As String
+        Dim folder As String = IndexTests.NewWorkFolder()
+        M_Path.RealIndexFilePath = folder & "\" & root & ".xml"
+        MODE_Index_D = root = "業務管理"
+        MODE_Index_C = Not MODE_Index_D
+        IS_MODE_COPY = False
+        Return folder
+    End Function
+
+    Private Shared Function NewSource(ByVal name As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "src" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, name), name)
+        Return Path.Combine(folder, name)
+    End Function
+
+    <Fact>
+    Public Sub EveryButtonShowsItsScreen()
+        Dim index As String = IndexTests.WriteIndex("業務管理", "市道改良設計", "K2020-04")
+        Directory.CreateDirectory(Path.GetDirectoryName(index.Replace("\", "/")) & "/写真/写真ファイル")
+        Dim seen As New List(Of String)
+        Dim dialogs As New Dialogs(DialogResult.OK)
+        dialogs.OnMainWindow =
+            Sub()
+                For Each pair In New Object()() {
+                        New Object() {ChildL1.cmdReport, ChildR_D02}, New Object() {ChildL1.cmdReport_Ori, ChildR_D03},
+                        New Object() {ChildL1.cmdDrawingXML, ChildR_D05}, New Object() {ChildL1.cmdPhotoXML, ChildR_D07},
+                        New Object() {ChildL1.cmdBED, ChildR_D09}, New Object() {ChildL1.cmdBRG, ChildR_D10},
+                        New Object() {ChildL1.cmdSTB, ChildR_D13}, New Object() {ChildL1.cmdOTHRS, ChildR_D11},
+                        New Object() {ChildL1.cmdIndexXML, ChildR_D01}}
+                    Dim button As Button = pair(0)
+                    button.PerformClick()
+                    seen.Add(ChildR.GetType().Name & If(ChildR Is pair(1) AndAlso ChildR.Visible AndAlso CType(button.Image, Bitmap).GetPixel(5, 5) = OnColor, "", " wrong"))
+                Next
+                ChildL1.cmdPhotoMODE.PerformClick()
+                seen.Add(ChildR.GetType().Name & If(IS_MODE_PHOTO_VIEW, " view", " sort"))
+            End Sub
+        IndexTests.OpenFromRecentList(dialogs)
+
+        Assert.Equal({"FrmReport", "FrmReportOri", "FrmDrawing", "FrmPhotoPIC", "FrmBoringBED", "FrmBoringBRG", "FrmSTB", "FrmBoringOTHRS", "FrmMakeIndexXML", "FrmPhotoPIC sort"}, seen)
+        Assert.True(Directory.Exists(M_Path.GetTempFolderPath(SubFolder.PHOTO_PIC)))
+    End Sub
+
+    <Fact>
+    Public Sub ConstructionIndexShowsOtherFilesUnderTheReportButton()
+        IndexTests.WriteIndex("工事管理", "橋梁補修工事", "K2010-04")
+        Dim shown As Form = Nothing
+        Dim soilTests As Boolean = True
+        IndexTests.OpenFromRecentList(New Dialogs() With {.OnMainWindow = Sub()
+                                                                               ChildL1.cmdReport.PerformClick()
+                                                                               shown = ChildR
+                                                                               soilTests = ChildL1.cmdSTB.Visible
+                                                                           End Sub})
+        Assert.IsType(Of FrmOTHRS)(shown)
+        Assert.False(soilTests)
+    End Sub
+
+    <Fact>
+    Public Sub FilesAreAddedCheckedAndDeletedToTheTrash()
+        Dim folder As String = OpenDirect("業務管理")
+        Dim report As String = NewSource("r" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".pdf")
+        Using dialogs As New Dialogs(DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.Yes), frm As New FrmReport()
+            frm.Show()
+            Drop(frm.DataGridView1, report)
+            Drop(frm.DataGridView1, report)
+            Drop(frm.DataGridView1, NewSource("㈱見積.txt"))
+            Drop(frm.DataGridView1, Path.GetDirectoryName(report))
+            Assert.Equal({Path.GetFileName(report)}, Names(frm.DataGridView1))
+            Assert.True(File.Exists(folder & "/報告書/" & Path.GetFileName(report)))
+            Assert.Equal(1, Directory.GetFileSystemEntries(folder & "/報告書").Length)
+
+            ClickCell(frm.DataGridView1, 1, 0)
+            Assert.Empty(Names(frm.DataGridView1))
+            Assert.True(File.Exists(M_Path.GetAppTrashFolderPath() & "\" & Path.GetFileName(report)))
+            Assert.Equal({"同名ファイルがすでに存在します。(" & Path.GetFileName(report) & ")", "ファイル名に使用できない文字 ㈱ が含まれています。",
+                          "フォルダを登録することは出来ません。", Path.GetFileName(report) & "を削除しますか？"}, dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FoldersAreAddedAndDeletedOnTheOtherFilesScreen()
+        Dim folder As String = OpenDirect("工事管理")
+        Dim source As String = Path.GetDirectoryName(NewSource("図.txt"))
+        Directory.CreateDirectory(source & "/sub")
+        File.WriteAllText(source & "/sub/b.txt", "b")
+        Using dialogs As New Dialogs(DialogResult.Yes), frm As New FrmOTHRS()
+            frm.Show()
+            Drop(frm.DataGridView1, source)
+            Dim copied As String = folder & "/その他/" & Path.GetFileName(source)
+            Assert.Equal({Path.GetFileName(source)}, Names(frm.DataGridView1))
+            Assert.True(File.Exists(copied & "/図.txt"))
+            Assert.True(File.Exists(copied & "/sub/b.txt"))
+
+            ClickCell(frm.DataGridView1, 1, 0)
+            Assert.False(Directory.Exists(copied))
+            Assert.True(File.Exists(M_Path.GetAppTrashFolderPath() & "\" & Path.GetFileName(source) & "\sub\b.txt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PhotoNamesAreComparedWithoutTheirPrefixAndMustBeJpeg()
+        Dim folder As String = OpenDirect("業務管理")
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        File.WriteAllText(folder & "/写真/写真ファイル/001現場.JPG", "")
+        Using dialogs As New Dialogs()
+            Assert.True(IsExistFile_Common("/tmp/in/現場.JPG", SubFolder.PHOTO_PIC))
+            Assert.True(IsExistFile_Common("/tmp/in/現場.png", SubFolder.PHOTO_PIC))
+            Assert.False(IsExistFile_Common("/tmp/in/全景.jpeg", SubFolder.PHOTO_PIC))
+            Assert.False(IsValidFileName("/tmp/in/[1].pdf"))
+            Assert.False(IsValidFileName("/tmp/①/a.pdf"))
+            Assert.Equal({"同名ファイルがすでに存在します。(現場.JPG)", "ファイル名称(拡張子)が正しくありません。(現場.png)",
+                          "ファイル名に使用できない文字 [ が含まれています。", "パス名に使用できない文字 ① が含まれています。"}, dialogs.Messages)
+        End Using
+    End Sub
+End Class
