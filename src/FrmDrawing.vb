@@ -480,7 +480,8 @@ Public Class FrmDrawing
                         Dim Match As Boolean = False
 
                         For intI = 0 To DataGridView1.RowCount - 1
-                            Str2 = Str1 & "\" & DataGridView1.Item(3, intI).Value
+                            ' Joined as GetFiles joins its results, so that they match under Mono too.
+                            Str2 = IO.Path.Combine(Str1, DataGridView1.Item(3, intI).Value)
                             ' Plain string comparison, so paths must match exactly, including
                             ' letter case.
                             If FullName = Str2 Then
@@ -536,7 +537,7 @@ Public Class FrmDrawing
             For intI = DataGridView1.RowCount - 1 To 0 Step -1
 
                 Dim Match As Boolean = False
-                Str2 = Str1 & "\" & DataGridView1.Item(3, intI).Value
+                Str2 = IO.Path.Combine(Str1, DataGridView1.Item(3, intI).Value)
 
                 For Each FullName In IO.Directory.GetFiles(Str1)
                     If FullName = Str2 Then
@@ -620,7 +621,9 @@ Public Class FrmDrawing
 
         ' Only cells the user actually changed are checked; untouched cells pass even if they
         ' exceed a limit.
-        If e.RowIndex <> dgv.NewRowIndex AndAlso dgv.IsCurrentCellDirty Then
+        ' Mono reports no dirty cell here, so there an edited text that differs counts as changed.
+        If e.RowIndex <> dgv.NewRowIndex AndAlso (dgv.IsCurrentCellDirty OrElse (dgv.IsCurrentCellInEditMode AndAlso
+                e.FormattedValue.ToString <> dgv.Item(e.ColumnIndex, e.RowIndex).FormattedValue & "")) Then
 
             If CheckKinsoku(e.FormattedValue.ToString) = False Then
                 '禁止文字を入力した時の処理
@@ -1071,15 +1074,16 @@ Public Class FrmDrawing
                 'ファイルを削除する
                 FullPath = GetFolderPath(SubFolder.DRAWING) & "\" & .Item(3, NowRow).Value
                 ' The row is removed only when the file was deleted or was already gone. If the
-                ' folder is missing, nothing changes.
+                ' folder is missing, nothing changes. It is deleted from the bound table, which
+                ' Mono does not do for a grid row removed with RemoveAt.
                 If IO.File.Exists(FullPath) Then
                     If DeleteFile(FullPath) Then
                         '型図ビューから削除
-                        .Rows.RemoveAt(NowRow)
+                        dTable_Drawing.Rows(NowRow).Delete()
                     End If
                 Else
                     '型図ビューから削除
-                    .Rows.RemoveAt(NowRow)
+                    dTable_Drawing.Rows(NowRow).Delete()
                 End If
             End If
 

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Answers the dialogs that a job opens, as a user would click them: each message box, folder or
 ''' file dialog in turn gets the next answer (OK once the answers run out), and its text is kept.
-''' When the main window opens, OnMainWindow runs in it; the window is then closed as 初期画面
+''' Forms of the program's own that open modally go to OnAppDialog. When the main window opens, OnMainWindow runs in it; the window is then closed as 初期画面
 ''' closes it, unless OnMainWindow did that itself.
 ''' </summary>
 Friend Class Dialogs
@@ -13,6 +13,8 @@ Friend Class Dialogs
     Private _mainWindowDone As Boolean
     Public ReadOnly Messages As New List(Of String)
     Public OnMainWindow As Action
+    ''' <summary>Runs with each modal form of the program itself that opens, such as FrmPhotoPicErr.</summary>
+    Public OnAppDialog As Action(Of Form)
 
     Public Sub New(ParamArray answers() As DialogResult)
         _answers = New Queue(Of DialogResult)(answers)
@@ -25,6 +27,10 @@ Friend Class Dialogs
                 Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
                 frm.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
+                Return
+            ElseIf frm.Visible AndAlso frm.Modal AndAlso OnAppDialog IsNot Nothing AndAlso frm IsNot MDIParentForm AndAlso
+                    frm.GetType().Assembly Is GetType(MDIParent).Assembly AndAlso _answered.Add(frm) Then
+                frm.BeginInvoke(New MethodInvoker(Sub() OnAppDialog(frm)))
                 Return
             End If
         Next

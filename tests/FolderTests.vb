@@ -7,13 +7,13 @@ Imports System.Drawing
 Public Class FolderTests
     Private Shared ReadOnly OnColor As Color = Color.FromArgb(240, 192, 96)
 
-    Private Shared Sub Drop(ByVal grid As DataGridView, ByVal ParamArray paths() As String)
+    Friend Shared Sub Drop(ByVal grid As DataGridView, ByVal ParamArray paths() As String)
         Dim data As New DataObject(DataFormats.FileDrop, paths)
         GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
             Invoke(grid, {New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
     End Sub
 
-    Private Shared Sub ClickCell(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
+    Friend Shared Sub ClickCell(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
         GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
             Invoke(grid, {New DataGridViewCellEventArgs(column, row)})
     End Sub

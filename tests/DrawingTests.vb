@@ -1,0 +1,94 @@
+Imports System.Text
+
+''' <summary>
+''' The drawing screen (J18): add, raster list, move, delete with renumbering, edit checks, the
+''' consistency check and 図面管理.xml.
+''' </summary>
+Public Class DrawingTests
+
+    Private Shared Function OpenDrawings(ByRef folder As String) As FrmDrawing
+        folder = IndexTests.NewWorkFolder()
+        M_Path.RealIndexFilePath = folder & "\業務管理.xml"
+        MODE_Index_D = True
+        MODE_Index_C = False
+        IS_MODE_COPY = False
+        Directory.CreateDirectory(folder & "/図面")
+        Dim frm As New FrmDrawing()
+        frm.Show()
+        Return frm
+    End Function
+
+    Private Shared Function Source(ByVal ParamArray names() As String) As String()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "drw" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(folder)
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(names, Function(n)
+                                                                          File.WriteAllText(Path.Combine(folder, n), n)
+                                                                          Return Path.Combine(folder, n)
+                                                                      End Function))
+    End Function
+
+    Private Shared Function Listed(ByVal grid As DataGridView, ByVal column As Integer) As String()
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataGridViewRow)(grid.Rows), Function(r) CStr(r.Cells(column).Value)))
+    End Function
+
+    <Fact>
+    Public Sub DrawingsAreNumberedMovedDeletedAndSaved()
+        Dim folder As String = Nothing
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using dialogs As New Dialogs(DialogResult.Yes), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, Source("平面図" & tag & ".pdf", "縦断図" & tag & ".dwg", "横断図" & tag & ".pdf", "scan.tif"))
+            Assert.Equal({"001平面図" & tag & ".pdf", "002縦断図" & tag & ".dwg", "003横断図" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
+            Assert.Equal({"scan.tif"}, Listed(frm.DataGridView2, 2))
+
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(2, 1)
+            frm.cmdUp1.PerformClick()
+            Assert.Equal({"001縦断図" & tag & ".dwg", "002平面図" & tag & ".pdf", "003横断図" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
+
+            FolderTests.ClickCell(frm.DataGridView1, 1, 0)
+            frm.DataGridView1.Item(5, 0).Value = "改訂1"
+            frm.MakeXML_D_Drawing()
+        End Using
+
+        Assert.Equal({"001平面図" & tag & ".pdf", "002横断図" & tag & ".pdf", "scan.tif", "図面管理.xml"},
+                     Linq.Enumerable.ToArray(Linq.Enumerable.OrderBy(Linq.Enumerable.Select(Directory.GetFiles(folder & "/図面"), Function(f) Path.GetFileName(f)), Function(n) n, StringComparer.Ordinal)))
+        Assert.True(File.Exists(M_Path.GetAppTrashFolderPath() & "\001縦断図" & tag & ".dwg"))
+        Dim xml As String = File.ReadAllText(folder & "/図面/図面管理.xml", Encoding.GetEncoding("Shift_JIS"))
+        Assert.Contains("<図面名>平面図" & tag & ".pdf</図面名>", xml)
+        Assert.Contains("<図面ファイル名>002横断図" & tag & ".pdf</図面ファイル名>", xml)
+        Assert.Contains("<図面番号>002</図面番号>", xml)
+        Assert.Contains("<予備>改訂1</予備>", xml)
+    End Sub
+
+    <Fact>
+    Public Sub ReturningToTheScreenReportsFilesAndRowsThatDoNotMatch()
+        Dim folder As String = Nothing
+        Dim errors As New List(Of String)
+        Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, Source("a.pdf", "b.pdf"))
+            File.Delete(folder & "/図面/002b.pdf")
+            File.WriteAllText(folder & "/図面/stray.pdf", "")
+            dialogs.OnAppDialog = Sub(err)
+                                      For Each row As DataRow In CType(err, FrmPhotoPicErr).MyTableErr.Rows
+                                          errors.Add(row("Serial") & ":" & row("FileNameJ"))
+                                      Next
+                                      err.Close()
+                                  End Sub
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+        End Using
+        Assert.Equal({":stray.pdf", "002:"}, errors)
+    End Sub
+
+    <Fact>
+    Public Sub ForbiddenCharactersAndLongNamesAreRefused()
+        Dim folder As String = Nothing
+        Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, Source("a.pdf"))
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(5, 0)
+            frm.DataGridView1.BeginEdit(True)
+            frm.DataGridView1.EditingControl.Text = "①" & New String("x"c, 254)
+            frm.DataGridView1.NotifyCurrentCellDirty(True)
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(3, 0)
+            Assert.Equal({"禁止文字が入力されています。", "文字数が制限を超えています(254文字以内)。"}, dialogs.Messages)
+        End Using
+    End Sub
+End Class
