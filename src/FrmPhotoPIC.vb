@@ -706,7 +706,8 @@ Public Class FrmPhotoPIC
             dlgR.Show()
 
             ' Directory.GetFiles returns the folder path joined with each name. The comparisons
-            ' below therefore match only when the folder paths have no trailing backslash.
+            ' below join the same way, so they also match under Mono, and match only when the
+            ' folder paths have no trailing backslash.
             If IO.Directory.Exists(PicFolder) Then
                 MyAllFilesPic = Directory.GetFiles(PicFolder)
             End If
@@ -729,8 +730,8 @@ Public Class FrmPhotoPIC
                     ' Reads names from grid column 3, so DataGridView1 must already be bound, with
                     ' all rows visible, when CheckData runs.
                     For i = 0 To DataGridView1.RowCount - 1
-                        FolderStr = PicFolder & "\" & DataGridView1(3, i).Value
-                        FolderStr1 = GetRealFolderPath(M_Path.SubFolder.PHOTO_PIC) & "\" & DataGridView1(3, i).Value
+                        FolderStr = IO.Path.Combine(PicFolder, DataGridView1(3, i).Value)
+                        FolderStr1 = IO.Path.Combine(GetRealFolderPath(M_Path.SubFolder.PHOTO_PIC), DataGridView1(3, i).Value)
                         If FName = FolderStr Or FName = FolderStr1 Then
                             Flag = True
                             Exit For
@@ -780,8 +781,8 @@ Public Class FrmPhotoPIC
                     Dim Flag As Boolean = False
 
                     For i = 0 To dTable_Sanko.Rows.Count - 1
-                        FolderStr = DraFolder & "\" & dTable_Sanko.Rows(i)("SankouFNameE")
-                        FolderStr1 = GetRealFolderPath(M_Path.SubFolder.PHOTO_DRA) & "\" & dTable_Sanko.Rows(i)("SankouFNameE")
+                        FolderStr = IO.Path.Combine(DraFolder, dTable_Sanko.Rows(i)("SankouFNameE"))
+                        FolderStr1 = IO.Path.Combine(GetRealFolderPath(M_Path.SubFolder.PHOTO_DRA), dTable_Sanko.Rows(i)("SankouFNameE"))
                         If FName = FolderStr Or FName = FolderStr1 Then
                             Flag = True
                             Exit For
@@ -825,8 +826,8 @@ Public Class FrmPhotoPIC
             Dim pCounter3 As Integer = 0
             For i = 0 To DataGridView1.RowCount - 1
                 Dim Flag As Boolean = False
-                FolderStr = PicFolder & "\" & DataGridView1(3, i).Value
-                FolderStr1 = GetRealFolderPath(M_Path.SubFolder.PHOTO_PIC) & "\" & DataGridView1(3, i).Value
+                FolderStr = IO.Path.Combine(PicFolder, DataGridView1(3, i).Value)
+                FolderStr1 = IO.Path.Combine(GetRealFolderPath(M_Path.SubFolder.PHOTO_PIC), DataGridView1(3, i).Value)
                 If MyAllFilesPic Is Nothing = False Then
                     For Each FName As String In MyAllFilesPic
                         If FName = FolderStr Or FName = FolderStr1 Then
@@ -879,8 +880,8 @@ Public Class FrmPhotoPIC
             ' deletion then cannot shift the rows still to be checked.
             For i = dTable_Sanko.Rows.Count - 1 To 0 Step -1
                 Dim Flag As Boolean = False
-                FolderStr = DraFolder & "\" & dTable_Sanko.Rows(i)("SankouFNameE")
-                FolderStr1 = GetRealFolderPath(M_Path.SubFolder.PHOTO_DRA) & "\" & dTable_Sanko.Rows(i)("SankouFNameE")
+                FolderStr = IO.Path.Combine(DraFolder, dTable_Sanko.Rows(i)("SankouFNameE"))
+                FolderStr1 = IO.Path.Combine(GetRealFolderPath(M_Path.SubFolder.PHOTO_DRA), dTable_Sanko.Rows(i)("SankouFNameE"))
                 If MyAllFilesDraw Is Nothing = False Then
                     For Each FName As String In MyAllFilesDraw
                         If FName = FolderStr Or FName = FolderStr1 Then
