@@ -1075,15 +1075,15 @@ Public Class FrmDrawing
                 FullPath = GetFolderPath(SubFolder.DRAWING) & "\" & .Item(3, NowRow).Value
                 ' The row is removed only when the file was deleted or was already gone. If the
                 ' folder is missing, nothing changes. It is deleted from the bound table, which
-                ' Mono does not do for a grid row removed with RemoveAt.
+                ' Mono does not do for RemoveAt.
                 If IO.File.Exists(FullPath) Then
                     If DeleteFile(FullPath) Then
                         '型図ビューから削除
-                        dTable_Drawing.Rows(NowRow).Delete()
+                        CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete()
                     End If
                 Else
                     '型図ビューから削除
-                    dTable_Drawing.Rows(NowRow).Delete()
+                    CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete()
                 End If
             End If
 

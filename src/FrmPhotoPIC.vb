@@ -1397,6 +1397,7 @@ Public Class FrmPhotoPIC
 
                 ' If the photo folder does not exist, nothing is removed and the function returns
                 ' its default False. The caller then leaves its row index unchanged.
+                ' Rows are deleted from the bound view, which Mono does not do for RemoveAt.
                 If IO.Directory.Exists(GetFolderPath(M_Path.SubFolder.PHOTO_PIC)) Then
                     '対象ファイルパス作成
                     MyPath = GetFolderPath(M_Path.SubFolder.PHOTO_PIC) & "\" & .Item(3, NowRow).Value
@@ -1406,7 +1407,7 @@ Public Class FrmPhotoPIC
                         ' folder still agree.
                         If DeleteFile(MyPath) = True Then '削除処理
                             'ファイルが存在する場合
-                            .Rows.RemoveAt(NowRow) '（DataGridの行削除）
+                            CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete() '（DataGridの行削除）
                             RemoveFile = True
                         Else
                             RemoveFile = False
@@ -1416,7 +1417,7 @@ Public Class FrmPhotoPIC
                         'ファイルが存在しない場合、データグリッド上から削除だけ行う(実ファイルが存在しないのはファイル抜けの表示があったときのみのはず)
                         '（ファイル操作無し）
                         '（DataGridの行削除）
-                        .Rows.RemoveAt(NowRow)
+                        CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete()
                         RemoveFile = True
                     End If
                 End If
@@ -2053,11 +2054,11 @@ Public Class FrmPhotoPIC
                     MyPath = GetFolderPath(M_Path.SubFolder.PHOTO_DRA) & "\" & .Item(3, NowRow).Value
                     If System.IO.File.Exists(MyPath) Then
                         If DeleteFile(MyPath) Then
-                            .Rows.RemoveAt(NowRow) '（DataGridの行削除）
+                            CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete() '（DataGridの行削除）
                         End If
                     Else
                         '（DataGridの行削除）
-                        .Rows.RemoveAt(NowRow)
+                        CType(.Rows(NowRow).DataBoundItem, DataRowView).Delete()
                     End If
                 End If
             End With
