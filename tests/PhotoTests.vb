@@ -1,0 +1,120 @@
+Imports System.Text
+
+''' <summary>
+''' The photo screen (J19, J21, J22, J24) and the numbering it rests on.
+''' </summary>
+Public Class PhotoTests
+    Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")
+
+    ''' <summary>The photo screen on a new delivery folder in direct mode, as FrmPhotoPIC's default instance.</summary>
+    Private Shared Function OpenPhotos(ByVal folder As String, Optional ByVal photoXml As String = "") As FrmPhotoPIC
+        M_Path.RealIndexFilePath = folder & "\業務管理.xml"
+        MODE_Index_D = True
+        MODE_Index_C = False
+        VersionStr = "K2020-04"
+        IS_MODE_COPY = False
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        Directory.CreateDirectory(folder & "/写真/参考図ファイル")
+        File.WriteAllText(folder & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & photoXml & "</photodata>", SJIS)
+        IndexTests.AppForms.FrmPhotoPIC = Nothing
+        IndexTests.AppForms.FrmPhotoPIC.Show()
+        Return IndexTests.AppForms.FrmPhotoPIC
+    End Function
+
+    ''' <summary>Photos named as given, each a copy of the test JPEG (whose EXIF date is 2025-06-30) unless it is a PNG.</summary>
+    Private Shared Function Photos(ByVal ParamArray names() As String) As String()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "pic" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(folder)
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(names, Function(n)
+                                                                          File.Copy("data/exif.jpg", Path.Combine(folder, n))
+                                                                          Return Path.Combine(folder, n)
+                                                                      End Function))
+    End Function
+
+    Private Shared Function Column(ByVal name As String) As String()
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataRow)(dTable_Photo.Select(Nothing, "Num ASC")), Function(r) CStr(r(name))))
+    End Function
+
+    Private Shared Function FilesIn(ByVal folder As String) As String()
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.OrderBy(Linq.Enumerable.Select(Directory.GetFiles(folder), Function(f) Path.GetFileName(f)), Function(n) n, StringComparer.Ordinal))
+    End Function
+
+    <Fact>
+    Public Sub PhotosAreAddedDeletedWithRenumberingAndSaved()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using dialogs As New Dialogs(DialogResult.OK, DialogResult.OK, DialogResult.Yes)
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            Dim added = Photos("全景" & tag & ".jpg", "近景" & tag & ".JPG", "図" & tag & ".png")
+            FolderTests.Drop(frm.DataGridView1, added)
+            FolderTests.Drop(frm.DataGridView1, added(0))
+            Assert.Equal({"001全景" & tag & ".jpg", "002近景" & tag & ".JPG"}, Column("FileNameE"))
+            Assert.Equal({"2025-06-30", "2025-06-30"}, Column("Date"))
+
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(0, 0)
+            frm.DataGridView1.Item(0, 0).Value = True
+            frm.cmdDel.PerformClick()
+            frm.MakeXML_D_Photo_Save()
+            frm.Close()
+            Assert.Equal({"ファイル名称(拡張子)が正しくありません。(図" & tag & ".png)", "同名ファイルがすでに存在します。(全景" & tag & ".jpg)", "選択された写真を削除しますか？"}, dialogs.Messages)
+        End Using
+
+        Assert.Equal({"001近景" & tag & ".JPG"}, FilesIn(folder & "/写真/写真ファイル"))
+        Assert.True(File.Exists(M_Path.GetAppTrashFolderPath() & "\001全景" & tag & ".jpg"))
+        Dim xml As String = File.ReadAllText(folder & "/写真/写真管理.xml", SJIS)
+        Assert.Contains("<写真ファイル名>001近景" & tag & ".JPG</写真ファイル名>", xml)
+        Assert.Contains("<撮影年月日>2025-06-30</撮影年月日>", xml)
+        Assert.DoesNotContain("全景", xml)
+    End Sub
+
+    <Fact>
+    Public Sub SortingByAnItemRenumbersTheFiles()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            FolderTests.Drop(frm.DataGridView1, Photos("c.jpg", "a.jpg", "b.jpg"))
+            dialogs.OnAppDialog = Sub(order)
+                                      With CType(order, FrmPhotoPicSortOrder)
+                                          .cboKey1.SelectedItem = "写真タイトル"
+                                          .cmdOK.PerformClick()
+                                      End With
+                                  End Sub
+            frm.cmdSortOrder.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Equal({"001a.jpg", "002b.jpg", "003c.jpg"}, Column("FileNameE"))
+        Assert.Equal({"001a.jpg", "002b.jpg", "003c.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+    End Sub
+
+    <Fact>
+    Public Sub AFileWithoutARowAndARowWithoutAFileAreReported()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002余分.jpg")
+        Dim errors As New List(Of String)
+        Using dialogs As New Dialogs() With {.OnAppDialog = Sub(err)
+                                                                 For Each row As DataRow In CType(err, FrmPhotoPicErr).MyTableErr.Rows
+                                                                     errors.Add(row("Serial") & ":" & row("FileNameJ"))
+                                                                 Next
+                                                                 err.Close()
+                                                             End Sub}
+            OpenPhotos(folder, "<写真情報><写真ファイル情報><写真ファイル名>001欠落.jpg</写真ファイル名></写真ファイル情報></写真情報>").Close()
+        End Using
+        Assert.Equal({":002余分.jpg", "001:"}, errors)
+    End Sub
+
+    <Fact>
+    Public Sub NumbersPast999TakeALetterPrefix()
+        Dim table As New DataTable()
+        table.Columns.Add("FileNameE")
+        table.Columns.Add("Num", GetType(Integer))
+        For i = 1 To 1001
+            table.Rows.Add("xxx" & i & ".jpg", 0)
+        Next
+        Using frm As New Form()
+            RenameFileName_Photo(frm, table)
+        End Using
+        Assert.Equal({"999999.jpg", "A001000.jpg", "A011001.jpg"}, {table.Rows(998)("FileNameE"), table.Rows(999)("FileNameE"), table.Rows(1000)("FileNameE")})
+        Assert.Equal(1001, table.Rows(1000)("Num"))
+    End Sub
+End Class
