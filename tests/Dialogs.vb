@@ -1,13 +1,14 @@
 ''' <summary>
 ''' Answers the dialogs that a job opens, as a user would click them: each message box, folder or
 ''' file dialog in turn gets the next answer (OK once the answers run out), and its text is kept.
+''' An answer that is a path is typed into a file dialog's name box and opened.
 ''' Forms of the program's own that open modally go to OnAppDialog. When the main window opens, OnMainWindow runs in it; the window is then closed as 初期画面
 ''' closes it, unless OnMainWindow did that itself.
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
 
-    Private ReadOnly _answers As Queue(Of DialogResult)
+    Private ReadOnly _answers As Queue(Of Object)
     Private ReadOnly _answered As New HashSet(Of Form)
     Private WithEvents _timer As New Timer With {.Interval = 50}
     Private _mainWindowDone As Boolean
@@ -16,8 +17,8 @@ Friend Class Dialogs
     ''' <summary>Runs with each modal form of the program itself that opens, such as FrmPhotoPicErr.</summary>
     Public OnAppDialog As Action(Of Form)
 
-    Public Sub New(ParamArray answers() As DialogResult)
-        _answers = New Queue(Of DialogResult)(answers)
+    Public Sub New(ParamArray answers() As Object)
+        _answers = New Queue(Of Object)(answers)
         _timer.Start()
     End Sub
 
@@ -26,7 +27,15 @@ Friend Class Dialogs
             If frm.Visible AndAlso frm.Modal AndAlso frm.GetType().Assembly Is GetType(Form).Assembly AndAlso _answered.Add(frm) Then
                 Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
-                frm.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
+                Dim answer As Object = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
+                If TypeOf answer Is String Then
+                    Dim owner As Object = frm.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+                    Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner)
+                    CType(field("fileNameComboBox"), ComboBox).Text = CStr(answer)
+                    CType(field("openSaveButton"), Button).PerformClick()
+                Else
+                    frm.DialogResult = CType(answer, DialogResult)
+                End If
                 Return
             ElseIf frm.Visible AndAlso frm.Modal AndAlso OnAppDialog IsNot Nothing AndAlso frm IsNot MDIParentForm AndAlso
                     frm.GetType().Assembly Is GetType(MDIParent).Assembly AndAlso _answered.Add(frm) Then
