@@ -152,12 +152,13 @@ Public Class FrmPicAlbum
                         If IO.File.Exists(S_FileName) Then
                             ' Bitmap.FromFile keeps the file open until the image is disposed,
                             ' which dRowAlbum_Sel_True does before each page change and on close.
-                            PicMain.Image = System.Drawing.Bitmap.FromFile(S_FileName)
+                            ' GetFullPath gives the separators that Mono's image loader needs.
+                            PicMain.Image = System.Drawing.Bitmap.FromFile(IO.Path.GetFullPath(S_FileName))
                             PicMain.SizeMode = PictureBoxSizeMode.Zoom
                         Else
                             If IS_MODE_COPY Then
                                 S_FileName = GetRealFolderPath(SubFolder.PHOTO_PIC) & "\" & dRow("FileNameE")
-                                PicMain.Image = System.Drawing.Bitmap.FromFile(S_FileName)
+                                PicMain.Image = System.Drawing.Bitmap.FromFile(IO.Path.GetFullPath(S_FileName))
                                 PicMain.SizeMode = PictureBoxSizeMode.Zoom
                             End If
                         End If

@@ -132,6 +132,33 @@ Public Class PhotoTests
     End Sub
 
     <Fact>
+    Public Sub TheAlbumShowsTheSelectedPhotos()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim shown As New List(Of String)
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            FolderTests.Drop(frm.DataGridView1, Photos("a.jpg", "b.jpg", "c.jpg"))
+            frm.cmdSelectAll.PerformClick()
+            frm.DataGridView1.Item(0, 1).Value = False
+            dialogs.OnAppDialog = Sub(album)
+                                      With CType(album, FrmPicAlbum)
+                                          Dim pictures = album
+                                          shown.Add(String.Join(" ", Linq.Enumerable.Select({"PicMain1", "PicMain2", "PicMain3"},
+                                                    Function(n) CType(pictures.Controls.Find(n, True)(0), PictureBox).Image IsNot Nothing)))
+                                          shown.Add(CStr(.DataGridView1.Item(1, 0).Value) & " " & CStr(.DataGridView2.Item(1, 0).Value))
+                                          .DataGridView2.Item(1, 7).Value = "新タイトル"
+                                          .CmdInf2.PerformClick()
+                                          .Close()
+                                      End With
+                                  End Sub
+            frm.cmdShow.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Equal({"True True False", "001a.jpg 003c.jpg"}, shown)
+        Assert.Equal({"a", "b", "新タイトル"}, Column("ShaTitle"))
+    End Sub
+
+    <Fact>
     Public Sub NumbersPast999TakeALetterPrefix()
         Dim table As New DataTable()
         table.Columns.Add("FileNameE")
