@@ -621,9 +621,7 @@ Public Class FrmDrawing
 
         ' Only cells the user actually changed are checked; untouched cells pass even if they
         ' exceed a limit.
-        ' Mono reports no dirty cell here, so there an edited text that differs counts as changed.
-        If e.RowIndex <> dgv.NewRowIndex AndAlso (dgv.IsCurrentCellDirty OrElse (dgv.IsCurrentCellInEditMode AndAlso
-                e.FormattedValue.ToString <> dgv.Item(e.ColumnIndex, e.RowIndex).FormattedValue & "")) Then
+        If e.RowIndex <> dgv.NewRowIndex AndAlso IsCellChanged(dgv, e) Then
 
             If CheckKinsoku(e.FormattedValue.ToString) = False Then
                 '禁止文字を入力した時の処理

@@ -2523,9 +2523,9 @@ Public Class FrmPhotoPIC
                 ' フォントロック、フォントの修正はできるようにする
                 ' 写真情報ファイル名のところ、写真ファイル名のところ
                 If dgv.CurrentCell.ReadOnly Then Continue For
-                ' Delete and Backspace leave columns 0 and 13 unchanged. They also change nothing
-                ' while the current cell is read-only.
-                If col = 0 Or col = 13 Then
+                ' Delete and Backspace leave the two check box columns, 0 and 代表写真, unchanged.
+                ' They also change nothing while the current cell is read-only.
+                If col = 0 Or col = Col_Daihyo Then
                     Continue For
                 End If
                 ' 消去処理
@@ -2641,7 +2641,7 @@ Public Class FrmPhotoPIC
         ' 新しい行を追加する行以外が対象
         If e.RowIndex <> dgv.NewRowIndex Then
             ' コミットされる値に変更されているかチェック
-            If dgv.IsCurrentCellDirty Then
+            If IsCellChanged(dgv, e) Then
                 ' エラー条件判定
                 If CheckKinsoku(e.FormattedValue.ToString) = False Then    '禁止文字が入力されていたらエラー
                     e.Cancel = True
@@ -2650,8 +2650,8 @@ Public Class FrmPhotoPIC
                 End If
 
                 ' Limits are counted in characters: 254 for column 4 and columns 6 to 10, 10 for
-                ' column 12. Column 3 keeps the 999 default. A value can fail both checks and show
-                ' both messages.
+                ' the date column just before 代表写真. Column 3 keeps the 999 default. A value can
+                ' fail both checks and show both messages.
                 Dim FrmNo As Integer = 999
 
                 Select Case e.ColumnIndex
@@ -2667,7 +2667,7 @@ Public Class FrmPhotoPIC
                         FrmNo = 254
                     Case 10
                         FrmNo = 254
-                    Case 12
+                    Case Col_Daihyo - 1
                         FrmNo = 10
                     Case 3
                     Case Else
@@ -2692,7 +2692,7 @@ Public Class FrmPhotoPIC
         ' 新しい行を追加する行以外が対象
         If e.RowIndex <> dgv.NewRowIndex Then
             ' コミットされる値に変更されているかチェック
-            If dgv.IsCurrentCellDirty Then
+            If IsCellChanged(dgv, e) Then
                 ' エラー条件判定
                 If CheckKinsoku(e.FormattedValue.ToString) = False Then    '禁止文字が入力されていたらエラー
                     e.Cancel = True

@@ -588,6 +588,15 @@ Module Module1
     End Function
 
     ''' <summary>
+    ''' True when the cell being validated holds a change. Mono reports no dirty cell while
+    ''' validating, so there an edited text that differs from the cell's value counts as changed.
+    ''' </summary>
+    Public Function IsCellChanged(ByVal dgv As DataGridView, ByVal e As DataGridViewCellValidatingEventArgs) As Boolean
+        Return dgv.IsCurrentCellDirty OrElse (dgv.IsCurrentCellInEditMode AndAlso
+            e.FormattedValue.ToString <> dgv.Item(e.ColumnIndex, e.RowIndex).FormattedValue & "")
+    End Function
+
+    ''' <summary>
     ''' 指定されたフォルダーが空かどうかを調べる
     ''' </summary>
     ''' <param name="dir">調べるフォルダー</param>

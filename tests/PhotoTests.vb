@@ -7,11 +7,11 @@ Public Class PhotoTests
     Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")
 
     ''' <summary>The photo screen on a new delivery folder in direct mode, as FrmPhotoPIC's default instance.</summary>
-    Private Shared Function OpenPhotos(ByVal folder As String, Optional ByVal photoXml As String = "") As FrmPhotoPIC
+    Private Shared Function OpenPhotos(ByVal folder As String, Optional ByVal photoXml As String = "", Optional ByVal version As String = "K2020-04") As FrmPhotoPIC
         M_Path.RealIndexFilePath = folder & "\業務管理.xml"
         MODE_Index_D = True
         MODE_Index_C = False
-        VersionStr = "K2020-04"
+        VersionStr = version
         IS_MODE_COPY = False
         Directory.CreateDirectory(folder & "/写真/写真ファイル")
         Directory.CreateDirectory(folder & "/写真/参考図ファイル")
@@ -156,6 +156,26 @@ Public Class PhotoTests
         End Using
         Assert.Equal({"True True False", "001a.jpg 003c.jpg"}, shown)
         Assert.Equal({"a", "b", "新タイトル"}, Column("ShaTitle"))
+    End Sub
+
+    <Theory>
+    <InlineData("K2020-04", 13, True)>
+    <InlineData("K2010-04", 12, False)>
+    Public Sub TheDateColumnFollowsTheVersionLayout(ByVal version As String, ByVal dateColumn As Integer, ByVal hasPlace As Boolean)
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder, version:=version)
+            FolderTests.Drop(frm.DataGridView1, Photos("a.jpg"))
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(dateColumn, 0)
+            frm.DataGridView1.BeginEdit(True)
+            frm.DataGridView1.EditingControl.Text = "2025-06-300"
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(4, 0)
+            frm.DataGridView1.CancelEdit()
+            frm.MakeXML_D_Photo_Save()
+            frm.Close()
+            Assert.Equal({"文字数が制限を超えています(10文字以内)。"}, dialogs.Messages)
+        End Using
+        Assert.Equal(hasPlace, File.ReadAllText(folder & "/写真/写真管理.xml", SJIS).Contains("<撮影箇所"))
     End Sub
 
     <Fact>
