@@ -12,11 +12,13 @@ Public Class FrmPhotoPicSort
 
     Private Sub FrmPhotoPicSort_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        'データ設定
-        SetDataTable()
-
+        ' The columns are designed, with AutoGenerateColumns off, before the table is bound;
+        ' bound first, Mono generates its own columns over the designed ones.
         'データグリッドの初期設定
         DesignDataGridView()
+
+        'データ設定
+        SetDataTable()
 
         '列幅の自動調整
         DataGridView1.AutoResizeColumns(System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells)
