@@ -103,17 +103,18 @@ Public Class PhotoTests
         Assert.Equal({":002余分.jpg", "001:"}, errors)
     End Sub
 
-    <Fact>
-    Public Sub PhotosAreImportedFromAnotherPhotoXml()
+    <Theory>
+    <InlineData("写真/写真管理.xml", "写真/写真ファイル", "001p1.jpg", "002p1.jpg")>
+    <InlineData("PHOTO.XML", "PIC", "P0000001.JPG", "002P0000001.JPG")>
+    Public Sub PhotosAreImportedFromAnotherPhotoXml(ByVal xmlName As String, ByVal picFolder As String, ByVal source As String, ByVal imported As String)
         Dim folder As String = IndexTests.NewWorkFolder()
         Dim other As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(other & "/写真/写真ファイル")
-        File.Copy("data/exif.jpg", other & "/写真/写真ファイル/001p1.jpg")
-        File.Copy("data/exif.jpg", other & "/写真/写真ファイル/002p2.jpg")
-        File.WriteAllText(other & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" &
-            "<写真情報><写真ファイル情報><写真ファイル名>001p1.jpg</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>一</写真タイトル></撮影工種区分></写真情報>" &
-            "<写真情報><写真ファイル情報><写真ファイル名>002p2.jpg</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>二</写真タイトル></撮影工種区分></写真情報></photodata>", SJIS)
-        Using dialogs As New Dialogs(other & "/写真/写真管理.xml")
+        Directory.CreateDirectory(other & "/" & picFolder)
+        File.Copy("data/exif.jpg", other & "/" & picFolder & "/" & source)
+        Directory.CreateDirectory(Path.GetDirectoryName(other & "/" & xmlName))
+        File.WriteAllText(other & "/" & xmlName, "<?xml version=""1.0"" encoding=""shift_jis""?><photodata><写真情報><写真ファイル情報><写真ファイル名>" & source &
+            "</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>一</写真タイトル></撮影工種区分></写真情報></photodata>", SJIS)
+        Using dialogs As New Dialogs(other & "/" & xmlName)
             Dim frm As FrmPhotoPIC = OpenPhotos(folder)
             FolderTests.Drop(frm.DataGridView1, Photos("既存.jpg"))
             dialogs.OnAppDialog = Sub(import)
@@ -127,8 +128,8 @@ Public Class PhotoTests
             frm.Close()
             Assert.Contains("写真を取り込みました。", dialogs.Messages)
         End Using
-        Assert.Equal({"001既存.jpg", "002p1.jpg", "003p2.jpg"}, Column("FileNameE"))
-        Assert.Equal({"001既存.jpg", "002p1.jpg", "003p2.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+        Assert.Equal({"001既存.jpg", imported}, Column("FileNameE"))
+        Assert.Equal({"001既存.jpg", imported}, FilesIn(folder & "/写真/写真ファイル"))
     End Sub
 
     <Fact>
