@@ -31,6 +31,13 @@ Public Class PhotoTests
                                                                       End Function))
     End Function
 
+    ''' <summary>One 写真情報 as the program writes it, for a photo file that is not there.</summary>
+    Private Shared Function Record(ByVal fileName As String) As String
+        Return "<写真情報><写真ファイル情報><写真ファイル名>" & fileName & "</写真ファイル名><写真ファイル日本語名>" & fileName.Substring(3) &
+               "</写真ファイル日本語名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真区分/><工種/><種別/><細別/><写真タイトル>欠落</写真タイトル>" &
+               "</撮影工種区分><撮影情報><撮影箇所/><撮影年月日>2025-06-30</撮影年月日></撮影情報><代表写真>0</代表写真></写真情報>"
+    End Function
+
     Private Shared Function Column(ByVal name As String) As String()
         Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataRow)(dTable_Photo.Select(Nothing, "Num ASC")), Function(r) CStr(r(name))))
     End Function
@@ -98,7 +105,7 @@ Public Class PhotoTests
                                                                  Next
                                                                  err.Close()
                                                              End Sub}
-            OpenPhotos(folder, "<写真情報><写真ファイル情報><写真ファイル名>001欠落.jpg</写真ファイル名></写真ファイル情報></写真情報>").Close()
+            OpenPhotos(folder, Record("001欠落.jpg")).Close()
         End Using
         Assert.Equal({":002余分.jpg", "001:"}, errors)
     End Sub
@@ -177,6 +184,24 @@ Public Class PhotoTests
             Assert.Equal({"文字数が制限を超えています(10文字以内)。"}, dialogs.Messages)
         End Using
         Assert.Equal(hasPlace, File.ReadAllText(folder & "/写真/写真管理.xml", SJIS).Contains("<撮影箇所"))
+    End Sub
+
+    <Fact>
+    Public Sub AMissingPhotoIsRelinkedAndSavedFromTheErrorList()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim replacement As String = Photos("差替.jpg")(0)
+        Using dialogs As New Dialogs(replacement)
+            dialogs.OnAppDialog = Sub(err)
+                                      With CType(err, FrmPhotoPicErr)
+                                          FolderTests.ClickCell(.DataGridView1, 3, 0)
+                                          .cmdEnd.PerformClick()
+                                      End With
+                                  End Sub
+            OpenPhotos(folder, Record("001欠落.jpg")).Close()
+            Assert.Contains("選択したファイルを登録しました。", dialogs.Messages)
+        End Using
+        Assert.Equal({"001差替.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+        Assert.Contains("<写真ファイル名>001差替.jpg</写真ファイル名>", File.ReadAllText(folder & "/写真/写真管理.xml", SJIS))
     End Sub
 
     <Fact>
