@@ -700,7 +700,7 @@ Public Class FrmPhotoPicImport
 
     ''' <summary>
     ''' Fails when a file in the import's reference folder has the same name as a reference drawing
-    ''' already registered in dTable_Sanko. The comparison is an exact full-path string match.
+    ''' already registered in dTable_Sanko. The comparison is an exact string match of the names.
     ''' </summary>
     Private Function CheckSanko() As Boolean
         Dim i As Integer
@@ -720,7 +720,8 @@ Public Class FrmPhotoPicImport
                 Dim overlap As Boolean = False
                 For i = 0 To dTable_Sanko.Rows.Count - 1  'ファイル数繰り返す
                     fname2 = FOLDER_SANKO & dTable_Sanko.Rows(i)("SankouFNameE")
-                    If file = fname2 Then
+                    ' Names are compared, as Mono's GetFiles puts a "/" after the folder's "\".
+                    If IO.Path.GetFileName(file) = IO.Path.GetFileName(fname2) Then
                         overlap = True
                         Exit For
                     End If

@@ -31,11 +31,12 @@ Public Class PhotoTests
                                                                       End Function))
     End Function
 
-    ''' <summary>One 写真情報 as the program writes it, for a photo file that is not there.</summary>
-    Private Shared Function Record(ByVal fileName As String) As String
+    ''' <summary>One 写真情報 as the program writes it, with a reference drawing when one is named.</summary>
+    Private Shared Function Record(ByVal fileName As String, Optional ByVal drawing As String = "") As String
         Return "<写真情報><写真ファイル情報><写真ファイル名>" & fileName & "</写真ファイル名><写真ファイル日本語名>" & fileName.Substring(3) &
                "</写真ファイル日本語名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真区分/><工種/><種別/><細別/><写真タイトル>欠落</写真タイトル>" &
-               "</撮影工種区分><撮影情報><撮影箇所/><撮影年月日>2025-06-30</撮影年月日></撮影情報><代表写真>0</代表写真></写真情報>"
+               "</撮影工種区分>" & If(drawing = "", "", "<付加情報><参考図ファイル名>" & drawing & "</参考図ファイル名><参考図ファイル日本語名>" & drawing &
+               "</参考図ファイル日本語名><参考図タイトル>図</参考図タイトル></付加情報>") & "<撮影情報><撮影箇所/><撮影年月日>2025-06-30</撮影年月日></撮影情報><代表写真>0</代表写真></写真情報>"
     End Function
 
     Private Shared Function Column(ByVal name As String) As String()
@@ -137,6 +138,34 @@ Public Class PhotoTests
         End Using
         Assert.Equal({"001既存.jpg", imported}, Column("FileNameE"))
         Assert.Equal({"001既存.jpg", imported}, FilesIn(folder & "/写真/写真ファイル"))
+    End Sub
+
+    <Fact>
+    Public Sub AnImportWithAReferenceDrawingOfARegisteredNameStops()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        Directory.CreateDirectory(folder & "/写真/参考図ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001現場.jpg")
+        File.Copy("data/exif.jpg", folder & "/写真/参考図ファイル/位置図.jpg")
+        Dim other As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(other & "/写真/参考図ファイル")
+        File.Copy("data/exif.jpg", other & "/写真/参考図ファイル/位置図.jpg")
+        File.WriteAllText(other & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & Record("001別.jpg", "位置図.jpg") & "</photodata>", SJIS)
+        Using dialogs As New Dialogs(other & "/写真/写真管理.xml")
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001現場.jpg", "位置図.jpg"))
+            dialogs.OnAppDialog = Sub(import)
+                                      With CType(import, FrmPhotoPicImport)
+                                          .cmdOpen.PerformClick()
+                                          .cmdLoad.PerformClick()
+                                          .cmdImport.PerformClick()
+                                          .Close()
+                                      End With
+                                  End Sub
+            frm.cmdImportPic.PerformClick()
+            frm.Close()
+            Assert.Contains("参考図ファイル名に重複があるため、処理を中止します(位置図.jpg）。", dialogs.Messages)
+        End Using
+        Assert.Equal({"001現場.jpg"}, Column("FileNameE"))
     End Sub
 
     <Fact>
