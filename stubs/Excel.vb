@@ -268,7 +268,7 @@ Namespace Microsoft.Office.Interop.Excel
                                    ByVal SaveWithDocument As Microsoft.Office.Core.MsoTriState,
                                    ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single) As Shape
             Dim pic As New Shape()
-            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(Filename)
+            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(System.IO.Path.GetFullPath(Filename))
                 pic.OriginalWidth = CSng(img.Width * 72 / img.HorizontalResolution)
                 pic.OriginalHeight = CSng(img.Height * 72 / img.VerticalResolution)
             End Using

@@ -7,7 +7,7 @@ Public Class PhotoTests
     Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")
 
     ''' <summary>The photo screen on a new delivery folder in direct mode, as FrmPhotoPIC's default instance.</summary>
-    Private Shared Function OpenPhotos(ByVal folder As String, Optional ByVal photoXml As String = "", Optional ByVal version As String = "K2020-04") As FrmPhotoPIC
+    Friend Shared Function OpenPhotos(ByVal folder As String, Optional ByVal photoXml As String = "", Optional ByVal version As String = "K2020-04") As FrmPhotoPIC
         M_Path.RealIndexFilePath = folder & "\業務管理.xml"
         MODE_Index_D = True
         MODE_Index_C = False
@@ -22,7 +22,7 @@ Public Class PhotoTests
     End Function
 
     ''' <summary>Photos named as given, each a copy of the test JPEG (whose EXIF date is 2025-06-30) unless it is a PNG.</summary>
-    Private Shared Function Photos(ByVal ParamArray names() As String) As String()
+    Friend Shared Function Photos(ByVal ParamArray names() As String) As String()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "pic" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(folder)
         Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(names, Function(n)

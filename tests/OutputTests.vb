@@ -1,0 +1,97 @@
+Imports System.Text
+
+''' <summary>
+''' The outputs to Excel (J25, J29, J30), read from what the Excel stand-in prints.
+''' </summary>
+Public Class OutputTests
+
+    ''' <summary>What the Excel stand-in prints while the action runs.</summary>
+    Friend Shared Function Printed(ByVal action As Action) As String
+        Dim out As New StringWriter()
+        Dim old As TextWriter = Console.Out
+        Console.SetOut(out)
+        Try
+            action()
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return out.ToString()
+    End Function
+
+    ''' <summary>An index made from the shipped template with the values the outputs read, opened as the program opens it.</summary>
+    Friend Shared Sub OpenIndex(ByVal root As String)
+        Dim doc As New Xml.XmlDocument()
+        doc.Load(My.Application.Info.DirectoryPath & "/" & root & ".XML")
+        For Each pair In {"業務名称=市道改良設計", "工事名称=市道改良設計", "契約番号=123", "発注部署名=道路課", "受注者名=測量社", "請負者名=建設社",
+                          "履行期間-着手=2026-04-01", "履行期間-完了=2027-03-31", "工期開始日=2026-04-01", "工期終了日=2027-03-31"}
+            Dim node As Xml.XmlNode = doc.DocumentElement(pair.Split("="c)(0))
+            If node IsNot Nothing Then node.InnerText = pair.Split("="c)(1)
+        Next
+        Dim path As String = IndexTests.NewWorkFolder() & "\" & root & ".xml"
+        Using writer As New Xml.XmlTextWriter(path.Replace("\", "/"), Encoding.GetEncoding("Shift_JIS"))
+            doc.Save(writer)
+        End Using
+        File.Copy(My.Application.Info.DirectoryPath & "/" & root & "03.dtd", IO.Path.GetDirectoryName(path.Replace("\", "/")) & "/" & root & "03.dtd")
+        M_Path.RealIndexFilePath = path
+        MODE_Index_D = root = "業務管理"
+        MODE_Index_C = Not MODE_Index_D
+        ReadIndexXML(path)
+    End Sub
+
+    <Fact>
+    Public Sub TheCDLabelHoldsTheIndexAndTheTypedValues()
+        OpenIndex("業務管理")
+        OutputExcel_VirusSoft = "ウイルスバスター"
+        OutputExcel_VirusDate = "2027/03/01"
+        OutputExcel_PrintNumber = "1"
+        OutputExcel_TotalNumber = "2"
+        Dim text As String = Printed(AddressOf OutputExcel_CDLabel)
+        Assert.Contains("F17: '123", text)
+        Assert.Contains("J19: 1　/　2 枚", text)
+        Assert.Contains("C20: 　　　市道改良設計", text)
+        Assert.Contains("F22: 令和09年3月", text)
+        Assert.Contains("D32: 発注者：道路課", text)
+        Assert.Contains("D34: 受注者：測量社", text)
+        Assert.Contains("H37: ウイルスバスター", text)
+        Assert.Contains("H38: 2027/03/01", text)
+    End Sub
+
+    <Fact>
+    Public Sub TheDeliverySlipHoldsTheNameNumberAndVirusCheck()
+        OpenIndex("工事管理")
+        OutputExcel_VirusSoft = "ウイルスバスター"
+        OutputExcel_VirusDate = "2027/03/01"
+        Dim text As String = Printed(AddressOf OutputExcel_Nouhin)
+        Assert.Contains("J18: 市道改良設計", text)
+        Assert.Contains("Z18: 123", text)
+        Assert.Contains("J27: ウイルスバスター", text)
+        Assert.Contains("J29: 2027/03/01", text)
+    End Sub
+
+    <Fact>
+    Public Sub TheAlbumPutsThreePhotosAPageAfterTheCover()
+        OpenIndex("業務管理")
+        Dim text As String = Nothing
+        Using dialogs As New Dialogs(DialogResult.Yes)
+            Dim frm As FrmPhotoPIC = PhotoTests.OpenPhotos(Path.GetDirectoryName(getRealIndexXmlPath().Replace("\", "/")))
+            FolderTests.Drop(frm.DataGridView1, PhotoTests.Photos("a.jpg", "b.jpg", "c.jpg", "d.jpg"))
+            frm.cmdSelectAll.PerformClick()
+            dialogs.OnAppDialog = Sub(album)
+                                      text = Printed(Sub() CType(album, FrmPicAlbum).cmdPrint.PerformClick())
+                                      album.Close()
+                                  End Sub
+            frm.cmdShow.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Contains("D12: 123", text)
+        Assert.Contains("D15: 市道改良設計", text)
+        Assert.Contains("D46: 測量社", text)
+        Assert.Contains("LeftHeader: &14 市道改良設計", text)
+        Assert.Contains("C3: a.jpg", text)
+        Assert.Contains("C12: a", text)
+        Assert.Contains("Merged: C6:C7", text)
+        Assert.Contains("at (20, 27) size 240 x 180", text)
+        Assert.Contains("PageBreak before row 48", text)
+        Assert.DoesNotContain("Sheet: インデックス", text)
+    End Sub
+End Class
