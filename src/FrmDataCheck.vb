@@ -535,12 +535,14 @@ Public Class FrmDataCheck
         End If
 
         '写真(画像ファイル)
-        If System.IO.Directory.Exists(GetFolderPath(SubFolder.PHOTO_PIC)) Then
+        ' In copy mode with 並べ替え有効化 off the photos stay in the delivery folder, which
+        ' GetDelPhotoFolderPath gives.
+        If System.IO.Directory.Exists(GetDelPhotoFolderPath(SubFolder.PHOTO_PIC)) Then
             '写真
             MyCode = MyData & "CP11"
             ' Only files directly in the folder are examined. The two tests below run
             ' independently, so one file can add two rows with the same message.
-            For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.PHOTO_PIC))
+            For Each MyFile In System.IO.Directory.GetFiles(GetDelPhotoFolderPath(SubFolder.PHOTO_PIC))
                 ' The characters at positions 2 and 3 of the file name must pass IsNumeric.
                 If IsNumeric(System.IO.Path.GetFileName(MyFile).Substring(1, 2)) = False Then
                     MyMsg = "ファイル名称が正しくありません：" & System.IO.Path.GetFileName(MyFile) & "。写真ファイルフォルダにJPG形式以外のファイルが格納されていないか、ファイル名称の先頭部分が数値になっているか確認してください。"
@@ -558,10 +560,10 @@ Public Class FrmDataCheck
         End If
 
         '参考図(画像ファイル)
-        If System.IO.Directory.Exists(GetFolderPath(SubFolder.PHOTO_DRA)) Then
+        If System.IO.Directory.Exists(GetDelPhotoFolderPath(SubFolder.PHOTO_DRA)) Then
             '参考図
             MyCode = MyData & "CP11"
-            For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.PHOTO_DRA))
+            For Each MyFile In System.IO.Directory.GetFiles(GetDelPhotoFolderPath(SubFolder.PHOTO_DRA))
                 '拡張子チェック
                 MyExt = System.IO.Path.GetExtension(MyFile)
                 If MyExt.ToUpper <> ".JPG" And MyExt.ToUpper <> ".JPEG" Then
@@ -578,11 +580,11 @@ Public Class FrmDataCheck
             MyCode = MyData & "CB11"
             MyMsg = "ボーリング交換用データフォルダにはXML形式以外は登録できません。"
 
-            ' Only files matching the pattern are counted here, and on Windows the match ignores
-            ' case, so .xml files count too. The comparison below adds one row however many other
-            ' files the folder holds.
-            For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.BORING_BED), "*.XML")
-                myLength += 1
+            ' Only .XML files are counted here, the extension compared upper-cased as Windows
+            ' matches "*.XML", so .xml files count too (Mono's pattern match is case-sensitive).
+            ' The comparison below adds one row however many other files the folder holds.
+            For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.BORING_BED))
+                If System.IO.Path.GetExtension(MyFile).ToUpper = ".XML" Then myLength += 1
             Next
             ' GetFiles without a pattern counts every file directly in the folder. Subfolders are
             ' not included.
@@ -616,8 +618,8 @@ Public Class FrmDataCheck
                 MyMsg = "報告書フォルダにPDF形式以外のファイルは格納できません。PDF形式以外のファイルは元データフォルダに格納してください。"
                 ' PDF files are counted against all files in the folder. Any other file raises one
                 ' DR01 row, however many such files there are.
-                For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.REPORT), "*.PDF")
-                    myLength += 1
+                For Each MyFile In System.IO.Directory.GetFiles(GetFolderPath(SubFolder.REPORT))
+                    If System.IO.Path.GetExtension(MyFile).ToUpper = ".PDF" Then myLength += 1
                 Next
                 i = System.IO.Directory.GetFiles(GetFolderPath(SubFolder.REPORT)).Length
                 If myLength <> i Then

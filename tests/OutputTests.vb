@@ -22,8 +22,10 @@ Public Class OutputTests
     Friend Shared Sub OpenIndex(ByVal root As String)
         Dim doc As New Xml.XmlDocument()
         doc.Load(My.Application.Info.DirectoryPath & "/" & root & ".XML")
-        For Each pair In {"業務名称=市道改良設計", "工事名称=市道改良設計", "契約番号=123", "発注部署名=道路課", "受注者名=測量社", "請負者名=建設社",
-                          "履行期間-着手=2026-04-01", "履行期間-完了=2027-03-31", "工期開始日=2026-04-01", "工期終了日=2027-03-31"}
+        For Each pair In {"業務名称=市道改良設計", "工事名称=市道改良設計", "契約番号=1234567890", "発注部署名=道路課", "受注者名=測量社", "請負者名=建設社",
+                          "履行期間-着手=2026-04-01", "履行期間-完了=2027-03-31", "工期開始日=2026-04-01", "工期終了日=2027-03-31", "住所=川崎市",
+                          "西側境界座標経度=1393000", "東側境界座標経度=1394000", "北側境界座標緯度=353000", "南側境界座標緯度=352000",
+                          "主な業務の内容=1", "業務分野コード=0400000", "業務概要=設計", "事業種別=1", "発注年度=2026", "工事分野=道路", "工事業種=舗装工事", "工事内容=舗装"}
             Dim node As Xml.XmlNode = doc.DocumentElement(pair.Split("="c)(0))
             If node IsNot Nothing Then node.InnerText = pair.Split("="c)(1)
         Next
@@ -31,10 +33,17 @@ Public Class OutputTests
         Using writer As New Xml.XmlTextWriter(path.Replace("\", "/"), Encoding.GetEncoding("Shift_JIS"))
             doc.Save(writer)
         End Using
-        File.Copy(My.Application.Info.DirectoryPath & "/" & root & "03.dtd", IO.Path.GetDirectoryName(path.Replace("\", "/")) & "/" & root & "03.dtd")
+        Dim folder As String = IO.Path.GetDirectoryName(path.Replace("\", "/"))
+        File.Copy(My.Application.Info.DirectoryPath & "/" & root & "03.dtd", folder & "/" & root & "03.dtd")
         M_Path.RealIndexFilePath = path
         MODE_Index_D = root = "業務管理"
         MODE_Index_C = Not MODE_Index_D
+        IS_MODE_COPY = False
+        VersionStr = "K2020-04"
+        For Each target In {M_Path.GetDrawingXMLPath(), M_Path.GetPhotoXMLPath()}
+            Directory.CreateDirectory(IO.Path.GetDirectoryName(target.Replace("\", "/")))
+            File.WriteAllText(target.Replace("\", "/"), "<?xml version=""1.0"" encoding=""shift_jis""?><data></data>", Encoding.GetEncoding("Shift_JIS"))
+        Next
         ReadIndexXML(path)
     End Sub
 
@@ -46,7 +55,7 @@ Public Class OutputTests
         OutputExcel_PrintNumber = "1"
         OutputExcel_TotalNumber = "2"
         Dim text As String = Printed(AddressOf OutputExcel_CDLabel)
-        Assert.Contains("F17: '123", text)
+        Assert.Contains("F17: '1234567890", text)
         Assert.Contains("J19: 1　/　2 枚", text)
         Assert.Contains("C20: 　　　市道改良設計", text)
         Assert.Contains("F22: 令和09年3月", text)
@@ -63,7 +72,7 @@ Public Class OutputTests
         OutputExcel_VirusDate = "2027/03/01"
         Dim text As String = Printed(AddressOf OutputExcel_Nouhin)
         Assert.Contains("J18: 市道改良設計", text)
-        Assert.Contains("Z18: 123", text)
+        Assert.Contains("Z18: 1234567890", text)
         Assert.Contains("J27: ウイルスバスター", text)
         Assert.Contains("J29: 2027/03/01", text)
     End Sub
@@ -83,7 +92,7 @@ Public Class OutputTests
             frm.cmdShow.PerformClick()
             frm.Close()
         End Using
-        Assert.Contains("D12: 123", text)
+        Assert.Contains("D12: 1234567890", text)
         Assert.Contains("D15: 市道改良設計", text)
         Assert.Contains("D46: 測量社", text)
         Assert.Contains("LeftHeader: &14 市道改良設計", text)

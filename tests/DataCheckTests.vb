@@ -1,0 +1,51 @@
+Imports System.Text
+
+''' <summary>
+''' The data check (J27) and its result sheet.
+''' </summary>
+Public Class DataCheckTests
+
+    ''' <summary>Runs the data check as FrmOutputSelect opens it and returns each error row as code and message.</summary>
+    Private Shared Function Check(Optional ByVal withSheet As Boolean = False) As String()
+        Dim found As New List(Of String)
+        Using dialogs As New Dialogs(DialogResult.Yes) With {.OnAppDialog = Sub(frm)
+                                                                For Each row As DataGridViewRow In CType(frm, FrmDataCheck).DataGridView1.Rows
+                                                                    found.Add(row.Cells(0).Value & " " & row.Cells(1).Value)
+                                                                Next
+                                                                If withSheet Then found.Add(OutputTests.Printed(Sub() CType(frm, FrmDataCheck).cmdExcel.PerformClick()))
+                                                                frm.Close()
+                                                            End Sub}
+            IndexTests.AppForms.FrmDataCheck.ShowDialog()
+        End Using
+        Return found.ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ACleanIndexReportsNoError()
+        OutputTests.OpenIndex("業務管理")
+        Directory.CreateDirectory(M_Path.GetFolderPath(SubFolder.REPORT))
+        File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/report.pdf", "")
+        Assert.Empty(Check())
+    End Sub
+
+    <Fact>
+    Public Sub FaultsAreReportedAndPutOnTheSheet()
+        OutputTests.OpenIndex("業務管理")
+        xmlDoc.DocumentElement("住所").InnerText = ""
+        Directory.CreateDirectory(M_Path.GetFolderPath(SubFolder.REPORT))
+        File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/report.pdf", "")
+        File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/memo.docx", "")
+        File.WriteAllText(M_Path.GetDrawingXMLPath(), "<?xml version=""1.0"" encoding=""shift_jis""?><drawingdata><図面情報><図面名>平面図</図面名>" &
+                          "<図面ファイル名>01平面図.pdf</図面ファイル名><図面番号>01</図面番号><予備/></図面情報><ソフトメーカ用TAG>Ver1.0</ソフトメーカ用TAG></drawingdata>", Encoding.GetEncoding("Shift_JIS"))
+        Dim found As String() = Check(withSheet:=True)
+        Dim sheet As String = found(found.Length - 1)
+        Assert.Equal({"DR01 報告書フォルダにPDF形式以外のファイルは格納できません。PDF形式以外のファイルは元データフォルダに格納してください。",
+                      "DX120 住所が入力されていません。", "RX021 図面番号は3文字固定です。(1行目)"},
+                     Linq.Enumerable.ToArray(Linq.Enumerable.OrderBy(Linq.Enumerable.Take(found, found.Length - 1), Function(f) f, StringComparer.Ordinal)))
+        Assert.Contains("C3: '1234567890", sheet)
+        Assert.Contains("C4: 市道改良設計", sheet)
+        Assert.Contains("A9: 1", sheet)
+        Assert.Contains("B11:", sheet)
+        Assert.Contains("DX120", sheet)
+    End Sub
+End Class
