@@ -138,6 +138,10 @@ Public Class FrmDiscDivide
 
             Files = Nothing
             Files = Directory.GetFiles(GetRealFolderPath(SubFolder.ROOT), "*", SearchOption.AllDirectories)
+            ' Joined below the root with "\" as GetRealFolderPath joins, which Mono's GetFiles does not.
+            For i As Integer = 0 To Files.Length - 1
+                Files(i) = GetRealFolderPath(SubFolder.ROOT) & Files(i).Substring(GetRealFolderPath(SubFolder.ROOT).Length).Replace("/", "\")
+            Next
 
             ' Sorting keeps files from one folder together and gives the same split on every run.
             Array.Sort(Files)

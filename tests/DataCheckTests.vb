@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The data check (J27) and its result sheet.
+''' The data check (J27) with its result sheet, and the disc split (J28).
 ''' </summary>
 Public Class DataCheckTests
 
@@ -47,5 +47,37 @@ Public Class DataCheckTests
         Assert.Contains("A9: 1", sheet)
         Assert.Contains("B11:", sheet)
         Assert.Contains("DX120", sheet)
+    End Sub
+
+    <Fact>
+    Public Sub TheDeliveryFolderIsSplitIntoDiscsWithTheirOwnIndex()
+        OutputTests.OpenIndex("業務管理")
+        Directory.CreateDirectory(M_Path.GetFolderPath(SubFolder.PHOTO_PIC))
+        File.Copy("data/exif.jpg", M_Path.GetFolderPath(SubFolder.PHOTO_PIC) & "/001a.jpg")
+        Directory.CreateDirectory(M_Path.GetFolderPath(SubFolder.REPORT))
+        File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/report.pdf", "pdf")
+        Dim output As String = IndexTests.NewWorkFolder()
+        File.WriteAllText(output & "/old.txt", "")
+        IS_MODE_COPY = False
+        Using dialogs As New Dialogs(DialogResult.OK, DialogResult.Yes) With {.OnAppDialog = Sub(frm)
+                                                                                With CType(frm, FrmDiscDivide)
+                                                                                    .cmdOpen.PerformClick()
+                                                                                    .optCD.Checked = True
+                                                                                    .cmdOutput.PerformClick()
+                                                                                    .Close()
+                                                                                End With
+                                                                            End Sub}
+            IndexTests.AppForms.FrmDiscDivide.ShowDialog()
+            Assert.Equal({"指定したフォルダは空ではありません。出力しますか？", output & "に出力しました。"}, Linq.Enumerable.Skip(dialogs.Messages, 1))
+        End Using
+        Dim index As String = File.ReadAllText(output & "/disc1/業務管理.xml", Encoding.GetEncoding("Shift_JIS"))
+        Assert.Contains("<メディア番号>1</メディア番号>", index)
+        Assert.Contains("<メディア総枚数>1</メディア総枚数>", index)
+        Assert.True(File.Exists(output & "/disc1/業務管理03.dtd"))
+        Assert.True(File.Exists(output & "/disc1/写真/写真ファイル/001a.jpg"))
+        Assert.True(File.Exists(output & "/disc1/写真/写真管理.xml"))
+        Assert.True(File.Exists(output & "/disc1/図面/図面管理.xml"))
+        Assert.True(File.Exists(output & "/disc1/報告書/report.pdf"))
+        Assert.False(Directory.Exists(output & "/disc2"))
     End Sub
 End Class
