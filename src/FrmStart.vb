@@ -73,8 +73,7 @@ Public Class FrmStart
 
             Dim cnt As Integer = 0
             For cnt = 0 To 4
-                ' At least the height of a line of Japanese text, or Mono draws no text in the row.
-                .Rows(cnt).Height = Math.Max(17, TextRenderer.MeasureText("あ", .Font).Height + 5)
+                .Rows(cnt).Height = 17
                 ' GetRecentFiles must return at least six entries, because rows 0 to 4 show
                 ' entries 1 to 5 and entry 0 is never shown.
                 .Item(0, cnt).Value = recentFiles(cnt + 1)
