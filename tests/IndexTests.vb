@@ -14,10 +14,14 @@ Public Class IndexTests
         End Get
     End Property
 
-    ''' <summary>A fresh FenleDex.ini whose default work folder is a new empty folder, which it returns.</summary>
+    ''' <summary>
+    ''' A fresh FenleDex.ini whose default work folder is a new empty folder, which it returns. The trash
+    ''' folder is made as the start screen makes it.
+    ''' </summary>
     Friend Shared Function NewWorkFolder(Optional ByVal dataNoCheck As Boolean = True) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "idx" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(folder)
+        Directory.CreateDirectory(M_Path.GetAppTrashFolderPath().Replace("\", "/"))
         File.WriteAllText(M_Path.GetAppIniFilePath().Replace("\", "/"),
                           "[Folder]" & vbCrLf & "DefaultFolder=" & folder & vbCrLf &
                           If(dataNoCheck, "[DataCheck]" & vbCrLf & "DataNoCheck_SW=1" & vbCrLf, ""))
