@@ -77,8 +77,8 @@ Public Class OutputTests
         Assert.Contains("J29: 2027/03/01", text)
     End Sub
 
-    <Fact>
-    Public Sub TheAlbumPutsThreePhotosAPageAfterTheCover()
+    ''' <summary>Four photos selected and shown in the album view, whose output button is pressed.</summary>
+    Private Shared Function AlbumOutput(ByVal button As Func(Of FrmPicAlbum, Button)) As String
         OpenIndex("業務管理")
         Dim text As String = Nothing
         Using dialogs As New Dialogs(DialogResult.Yes)
@@ -86,14 +86,21 @@ Public Class OutputTests
             FolderTests.Drop(frm.DataGridView1, PhotoTests.Photos("a.jpg", "b.jpg", "c.jpg", "d.jpg"))
             frm.cmdSelectAll.PerformClick()
             dialogs.OnAppDialog = Sub(album)
-                                      text = Printed(Sub() CType(album, FrmPicAlbum).cmdPrint.PerformClick())
+                                      text = Printed(Sub() button(CType(album, FrmPicAlbum)).PerformClick())
                                       album.Close()
                                   End Sub
             frm.cmdShow.PerformClick()
             frm.Close()
         End Using
+        Return text
+    End Function
+
+    <Fact>
+    Public Sub TheAlbumPutsThreePhotosAPageAfterTheCover()
+        Dim text As String = AlbumOutput(Function(album) album.cmdPrint)
         Assert.Contains("D12: 1234567890", text)
         Assert.Contains("D15: 市道改良設計", text)
+        Assert.Contains("D18: 令和08年4月1日～令和09年3月31日", text)
         Assert.Contains("D46: 測量社", text)
         Assert.Contains("LeftHeader: &14 市道改良設計", text)
         Assert.Contains("C3: a.jpg", text)
@@ -102,5 +109,17 @@ Public Class OutputTests
         Assert.Contains("at (20, 27) size 240 x 180", text)
         Assert.Contains("PageBreak before row 48", text)
         Assert.DoesNotContain("Sheet: インデックス", text)
+    End Sub
+
+    <Fact>
+    Public Sub TheIndexPutsThreePhotosARow()
+        Dim text As String = AlbumOutput(Function(album) album.cmdPrintIndex)
+        Assert.Contains("001a.jpg at (20, 37) size", text)
+        Assert.Contains("003c.jpg at (320, 37) size", text)
+        Assert.Contains("004d.jpg at (20, 158.5) size", text)
+        Assert.Contains("x 100", text)
+        Assert.Contains("C11: c", text)
+        Assert.Contains("A20: d", text)
+        Assert.DoesNotContain("Sheet: アルバム", text)
     End Sub
 End Class
