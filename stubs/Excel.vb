@@ -269,8 +269,9 @@ Namespace Microsoft.Office.Interop.Excel
                                    ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single) As Shape
             Dim pic As New Shape()
             Using img As System.Drawing.Image = System.Drawing.Image.FromFile(System.IO.Path.GetFullPath(Filename))
-                pic.OriginalWidth = CSng(img.Width * 72 / img.HorizontalResolution)
-                pic.OriginalHeight = CSng(img.Height * 72 / img.VerticalResolution)
+                ' A picture that records no resolution is taken at 96 dpi, as Windows takes it.
+                pic.OriginalWidth = CSng(img.Width * 72 / If(img.HorizontalResolution > 0, img.HorizontalResolution, 96))
+                pic.OriginalHeight = CSng(img.Height * 72 / If(img.VerticalResolution > 0, img.VerticalResolution, 96))
             End Using
             pic.FileName = Filename
             pic.Left = Left : pic.Top = Top : pic.Width = Width : pic.Height = Height
