@@ -174,6 +174,23 @@ Public Class IndexTests
     End Sub
 
     <Fact>
+    Public Sub AnotherFileNameOrAMissingFileIsRefused()
+        NewWorkFolder()
+        File.WriteAllText(M_Path.GetAppIniFilePath().Replace("\", "/"), "[RecentFiles]" & vbCrLf & "File1=/tmp/写真管理.xml" & vbCrLf & "File2=/tmp/無い/業務管理.xml" & vbCrLf)
+        Dim wrongName As New Dialogs()
+        OpenFromRecentList(wrongName)
+        Dim missing As New Dialogs()
+        With AppForms.FrmStart
+            .DataGridView1.CurrentCell = .DataGridView1.Item(0, 1)
+            Using missing
+                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(.DataGridView1, {EventArgs.Empty})
+            End Using
+        End With
+        Assert.Equal({"業務管理.xmlまたは工事管理.xmlを指定してください。"}, wrongName.Messages)
+        Assert.Equal({"指定されたファイルは存在しません。"}, missing.Messages)
+    End Sub
+
+    <Fact>
     Public Sub AnIndexWithoutAKnownVersionOpensAsK201004()
         WriteIndex("工事管理", "橋梁補修工事", "")
         OpenFromRecentList(New Dialogs())
