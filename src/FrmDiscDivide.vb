@@ -139,8 +139,9 @@ Public Class FrmDiscDivide
             Files = Nothing
             Files = Directory.GetFiles(GetRealFolderPath(SubFolder.ROOT), "*", SearchOption.AllDirectories)
             ' Joined below the root with "\" as GetRealFolderPath joins, which Mono's GetFiles does not.
+            Dim RootPath As String = GetRealFolderPath(SubFolder.ROOT)
             For i As Integer = 0 To Files.Length - 1
-                Files(i) = GetRealFolderPath(SubFolder.ROOT) & Files(i).Substring(GetRealFolderPath(SubFolder.ROOT).Length).Replace("/", "\")
+                Files(i) = RootPath & Files(i).Substring(RootPath.Length).Replace("/", "\")
             Next
 
             ' Sorting keeps files from one folder together and gives the same split on every run.

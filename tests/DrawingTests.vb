@@ -18,15 +18,6 @@ Public Class DrawingTests
         Return frm
     End Function
 
-    Private Shared Function Source(ByVal ParamArray names() As String) As String()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "drw" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        Directory.CreateDirectory(folder)
-        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(names, Function(n)
-                                                                          File.WriteAllText(Path.Combine(folder, n), n)
-                                                                          Return Path.Combine(folder, n)
-                                                                      End Function))
-    End Function
-
     Private Shared Function Listed(ByVal grid As DataGridView, ByVal column As Integer) As String()
         Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataGridViewRow)(grid.Rows), Function(r) CStr(r.Cells(column).Value)))
     End Function
@@ -36,7 +27,7 @@ Public Class DrawingTests
         Dim folder As String = Nothing
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
         Using dialogs As New Dialogs(DialogResult.Yes), frm As FrmDrawing = OpenDrawings(folder)
-            FolderTests.Drop(frm.DataGridView1, Source("平面図" & tag & ".pdf", "縦断図" & tag & ".dwg", "横断図" & tag & ".pdf", "scan.tif"))
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("平面図" & tag & ".pdf", "縦断図" & tag & ".dwg", "横断図" & tag & ".pdf", "scan.tif"))
             Assert.Equal({"001平面図" & tag & ".pdf", "002縦断図" & tag & ".dwg", "003横断図" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
             Assert.Equal({"scan.tif"}, Listed(frm.DataGridView2, 2))
 
@@ -50,7 +41,7 @@ Public Class DrawingTests
         End Using
 
         Assert.Equal({"001平面図" & tag & ".pdf", "002横断図" & tag & ".pdf", "scan.tif", "図面管理.xml"},
-                     Linq.Enumerable.ToArray(Linq.Enumerable.OrderBy(Linq.Enumerable.Select(Directory.GetFiles(folder & "/図面"), Function(f) Path.GetFileName(f)), Function(n) n, StringComparer.Ordinal)))
+                     PhotoTests.FilesIn(folder & "/図面"))
         Assert.True(File.Exists(M_Path.GetAppTrashFolderPath() & "\001縦断図" & tag & ".dwg"))
         Dim xml As String = File.ReadAllText(folder & "/図面/図面管理.xml", Encoding.GetEncoding("Shift_JIS"))
         Assert.Contains("<図面名>平面図" & tag & ".pdf</図面名>", xml)
@@ -64,7 +55,7 @@ Public Class DrawingTests
         Dim folder As String = Nothing
         Dim errors As New List(Of String)
         Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
-            FolderTests.Drop(frm.DataGridView1, Source("a.pdf", "b.pdf"))
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a.pdf", "b.pdf"))
             File.Delete(folder & "/図面/002b.pdf")
             File.WriteAllText(folder & "/図面/stray.pdf", "")
             dialogs.OnAppDialog = Sub(err)
@@ -82,7 +73,7 @@ Public Class DrawingTests
     Public Sub ForbiddenCharactersAndLongNamesAreRefused()
         Dim folder As String = Nothing
         Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
-            FolderTests.Drop(frm.DataGridView1, Source("a.pdf"))
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a.pdf"))
             frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(5, 0)
             frm.DataGridView1.BeginEdit(True)
             frm.DataGridView1.EditingControl.Text = "①" & New String("x"c, 254)

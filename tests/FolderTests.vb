@@ -32,11 +32,14 @@ Public Class FolderTests
         Return folder
     End Function
 
-    Private Shared Function NewSource(ByVal name As String) As String
+    ''' <summary>Files of the given names, each holding its name, in a new folder outside the delivery folder.</summary>
+    Friend Shared Function Sources(ByVal ParamArray names() As String) As String()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "src" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, name), name)
-        Return Path.Combine(folder, name)
+        Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(names, Function(n)
+                                                                          File.WriteAllText(Path.Combine(folder, n), n)
+                                                                          Return Path.Combine(folder, n)
+                                                                      End Function))
     End Function
 
     <Fact>
@@ -83,12 +86,12 @@ Public Class FolderTests
     <Fact>
     Public Sub FilesAreAddedCheckedAndDeletedToTheTrash()
         Dim folder As String = OpenDirect("業務管理")
-        Dim report As String = NewSource("r" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".pdf")
+        Dim report As String = Sources("r" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".pdf")(0)
         Using dialogs As New Dialogs(DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.Yes), frm As New FrmReport()
             frm.Show()
             Drop(frm.DataGridView1, report)
             Drop(frm.DataGridView1, report)
-            Drop(frm.DataGridView1, NewSource("㈱見積.txt"))
+            Drop(frm.DataGridView1, Sources("㈱見積.txt"))
             Drop(frm.DataGridView1, Path.GetDirectoryName(report))
             Assert.Equal({Path.GetFileName(report)}, Names(frm.DataGridView1))
             Assert.True(File.Exists(folder & "/報告書/" & Path.GetFileName(report)))
@@ -105,7 +108,7 @@ Public Class FolderTests
     <Fact>
     Public Sub FoldersAreAddedAndDeletedOnTheOtherFilesScreen()
         Dim folder As String = OpenDirect("工事管理")
-        Dim source As String = Path.GetDirectoryName(NewSource("図.txt"))
+        Dim source As String = Path.GetDirectoryName(Sources("図.txt")(0))
         Directory.CreateDirectory(source & "/sub")
         File.WriteAllText(source & "/sub/b.txt", "b")
         Using dialogs As New Dialogs(DialogResult.Yes), frm As New FrmOTHRS()

@@ -51,16 +51,19 @@ Public Class IndexTests
         Return frm
     End Function
 
+    ''' <summary>Types the three fields a business index needs when the data check setting is on.</summary>
+    Private Shared Sub FillBusinessIndex(ByVal frm As FrmMakeIndexXML)
+        frm.txtWorkName.Text = "市道改良設計"
+        frm.txtContractNumber.Text = "2026001"
+        frm.txtOrderPost.Text = "道路課"
+    End Sub
+
     <Fact>
     Public Sub NewBusinessIndexWritesTheFolderAndOpensTheMainWindow()
         Dim folder As String = NewWorkFolder()
         Dim shown As String = Nothing
         Dim dialogs As New Dialogs() With {.OnMainWindow = Sub() shown = CType(ChildR_D01, FrmMakeIndexXML).txtWorkName.Text}
-        NewIndex(AppForms.FrmStart.cmdNewD, Sub(frm)
-                                       frm.txtWorkName.Text = "市道改良設計"
-                                       frm.txtContractNumber.Text = "2026001"
-                                       frm.txtOrderPost.Text = "道路課"
-                                   End Sub, dialogs)
+        NewIndex(AppForms.FrmStart.cmdNewD, AddressOf FillBusinessIndex, dialogs)
 
         Dim xml As String = File.ReadAllText(folder & "/業務管理.xml", SJIS)
         Assert.Contains("<業務名称>市道改良設計</業務名称>", xml)
@@ -93,11 +96,7 @@ Public Class IndexTests
     Public Sub AnEmptyRequiredFieldWritesNothing()
         Dim folder As String = NewWorkFolder(dataNoCheck:=False)
         Dim dialogs As New Dialogs()
-        NewIndex(AppForms.FrmStart.cmdNewD, Sub(frm)
-                                       frm.txtWorkName.Text = "市道改良設計"
-                                       frm.txtContractNumber.Text = "2026001"
-                                       frm.txtOrderPost.Text = "道路課"
-                                   End Sub, dialogs)
+        NewIndex(AppForms.FrmStart.cmdNewD, AddressOf FillBusinessIndex, dialogs)
         AppForms.FrmMakeIndexXML.Close()
 
         Assert.Equal({"必須項目が入力されていません。"}, dialogs.Messages)
@@ -109,25 +108,26 @@ Public Class IndexTests
         Dim folder As String = NewWorkFolder()
         File.WriteAllText(folder & "/memo.txt", "")
         Dim dialogs As New Dialogs()
-        NewIndex(AppForms.FrmStart.cmdNewD, Sub(frm)
-                                       frm.txtWorkName.Text = "市道改良設計"
-                                       frm.txtContractNumber.Text = "2026001"
-                                       frm.txtOrderPost.Text = "道路課"
-                                   End Sub, dialogs)
+        NewIndex(AppForms.FrmStart.cmdNewD, AddressOf FillBusinessIndex, dialogs)
         AppForms.FrmMakeIndexXML.Close()
 
         Assert.Contains("空ではないフォルダを作業フォルダにすることは出来ません。", dialogs.Messages)
         Assert.False(File.Exists(folder & "/業務管理.xml"))
     End Sub
 
-    ''' <summary>Double-clicks the first recent file on the start screen, as J5 does.</summary>
-    Friend Shared Sub OpenFromRecentList(ByVal dialogs As Dialogs)
-        AppForms.FrmStart = Nothing
-        AppForms.FrmStart.Show()
+    ''' <summary>Double-clicks the current recent file on the start screen, as J5 does, answering with the dialogs given.</summary>
+    Private Shared Sub DoubleClickRecentFile(ByVal dialogs As Dialogs)
         Using dialogs
             GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
                 Invoke(AppForms.FrmStart.DataGridView1, {EventArgs.Empty})
         End Using
+    End Sub
+
+    ''' <summary>Double-clicks the first recent file on a new start screen.</summary>
+    Friend Shared Sub OpenFromRecentList(ByVal dialogs As Dialogs)
+        AppForms.FrmStart = Nothing
+        AppForms.FrmStart.Show()
+        DoubleClickRecentFile(dialogs)
     End Sub
 
     <Fact>
@@ -163,10 +163,7 @@ Public Class IndexTests
         With AppForms.FrmStart
             .RadioButton2.Checked = True
             .DataGridView1.CurrentCell = .DataGridView1.Item(0, 1)
-            Using dialogs As New Dialogs() With {.OnMainWindow = Sub() shown = CType(ChildR_D01, FrmMakeIndexXML).txtWorkName.Text}
-                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                    Invoke(.DataGridView1, {EventArgs.Empty})
-            End Using
+            DoubleClickRecentFile(New Dialogs() With {.OnMainWindow = Sub() shown = CType(ChildR_D01, FrmMakeIndexXML).txtWorkName.Text})
         End With
         Assert.Equal("二件目", shown)
         Assert.False(IS_MODE_COPY)
@@ -180,12 +177,8 @@ Public Class IndexTests
         Dim wrongName As New Dialogs()
         OpenFromRecentList(wrongName)
         Dim missing As New Dialogs()
-        With AppForms.FrmStart
-            .DataGridView1.CurrentCell = .DataGridView1.Item(0, 1)
-            Using missing
-                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(.DataGridView1, {EventArgs.Empty})
-            End Using
-        End With
+        AppForms.FrmStart.DataGridView1.CurrentCell = AppForms.FrmStart.DataGridView1.Item(0, 1)
+        DoubleClickRecentFile(missing)
         Assert.Equal({"業務管理.xmlまたは工事管理.xmlを指定してください。"}, wrongName.Messages)
         Assert.Equal({"指定されたファイルは存在しません。"}, missing.Messages)
     End Sub

@@ -43,7 +43,7 @@ Public Class PhotoTests
         Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataRow)(dTable_Photo.Select(Nothing, "Num ASC")), Function(r) CStr(r(name))))
     End Function
 
-    Private Shared Function FilesIn(ByVal folder As String) As String()
+    Friend Shared Function FilesIn(ByVal folder As String) As String()
         Return Linq.Enumerable.ToArray(Linq.Enumerable.OrderBy(Linq.Enumerable.Select(Directory.GetFiles(folder), Function(f) Path.GetFileName(f)), Function(n) n, StringComparer.Ordinal))
     End Function
 
