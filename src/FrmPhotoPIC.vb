@@ -227,9 +227,9 @@ Public Class FrmPhotoPIC
         dCol_Shatype = dTable_Photo.Columns.Add("Koshuyobi", System.Type.GetType("System.String"))
         dCol_Place = dTable_Photo.Columns.Add("Place", System.Type.GetType("System.String"))
         dCol_Date = dTable_Photo.Columns.Add("Date", System.Type.GetType("System.String"))
-        ' Daihyo is a String column even though the grid shows it as a check box. True and False
-        ' are stored as "True" and "False", which the save maps to "1" and "0".
-        dCol_Daihyo = dTable_Photo.Columns.Add("Daihyo", System.Type.GetType("System.String"))
+        ' Daihyo is a Boolean column, so that the grid's check box draws its tick. Its text is
+        ' "True" or "False", which the save maps to "1" and "0".
+        dCol_Daihyo = dTable_Photo.Columns.Add("Daihyo", System.Type.GetType("System.Boolean"))
         dCol_Tree = dTable_Photo.Columns.Add("TreeIDX", System.Type.GetType("System.Int32"))
         dCol_Num = dTable_Photo.Columns.Add("Num", System.Type.GetType("System.Int32"))
 

@@ -27,13 +27,13 @@ Public Class FrmPhotoPicSortOrder
         Next
         sortKeys.Add("Num ASC")
 
-        Dim dTable_Temp As DataTable = Module1.dTable_Photo.Clone
-        For Each dr As DataRow In Module1.dTable_Photo.Select(Nothing, String.Join(", ", sortKeys))
-            dTable_Temp.ImportRow(dr)
+        ' The shared table is reordered in place, so every grid bound to it follows.
+        Dim sortedItems = Array.ConvertAll(Module1.dTable_Photo.Select(Nothing, String.Join(", ", sortKeys)), Function(dr) dr.ItemArray)
+        For i As Integer = 0 To sortedItems.Length - 1
+            Module1.dTable_Photo.Rows(i).ItemArray = sortedItems(i)
         Next
 
-        RenameFileName_Photo(Me, dTable_Temp)
-        Module1.dTable_Photo = dTable_Temp
+        RenameFileName_Photo(Me, Module1.dTable_Photo)
 
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

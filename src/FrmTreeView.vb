@@ -439,11 +439,23 @@ Public Class FrmTreeView
 
     Private Sub cmdPhotoMODE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPhotoMODE.Click
 
+        If IsXMLfolderOpen() Then
+            Exit Sub
+        End If
+
         If MessageBox.Show("並べ替え操作を実行できるようにするため、動作モードを切り替えます。切り替えに当たって保存操作を実行します。よろしいですか？",
             "並べ替え有効化",
             MessageBoxButtons.OKCancel, MessageBoxIcon.Question
         ) <> Windows.Forms.DialogResult.OK Then
             Exit Sub 'キャンセル
+        End If
+
+        ' The save that the question announces, as 保存 does it. In copy mode the write-back
+        ' runs while IS_MODE_PHOTO_VIEW is still True, so it keeps the delivery folder's photos
+        ' and adds those of the working copy.
+        SaveDataAll()
+        If IS_MODE_COPY AndAlso Not CopyFromTemporaryFolder() Then
+            Exit Sub
         End If
 
         ' Cleared before the copies below, and set back to True only on return to the start

@@ -75,23 +75,82 @@ Public Class PhotoTests
         Assert.DoesNotContain("全景", xml)
     End Sub
 
-    <Fact>
-    Public Sub SortingByAnItemRenumbersTheFiles()
+    ''' <summary>項目毎の並べ替え from the photo screen, or from inside 写真並べ替え, which is then closed.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub SortingByAnItemRenumbersTheFilesAndTheGridFollows(ByVal insideDragSort As Boolean)
         Dim folder As String = IndexTests.NewWorkFolder()
+        Dim shown As String() = Nothing
         Using dialogs As New Dialogs()
             Dim frm As FrmPhotoPIC = OpenPhotos(folder)
             FolderTests.Drop(frm.DataGridView1, Photos("c.jpg", "a.jpg", "b.jpg"))
-            dialogs.OnAppDialog = Sub(order)
-                                      With CType(order, FrmPhotoPicSortOrder)
+            dialogs.OnAppDialog = Sub(dialog)
+                                      If TypeOf dialog Is FrmPhotoPicSort Then
+                                          CType(dialog, FrmPhotoPicSort).cmdSortOrder.PerformClick()
+                                          CType(dialog, FrmPhotoPicSort).cmdClose.PerformClick()
+                                          Return
+                                      End If
+                                      With CType(dialog, FrmPhotoPicSortOrder)
                                           .cboKey1.SelectedItem = "写真タイトル"
                                           .cmdOK.PerformClick()
                                       End With
                                   End Sub
-            frm.cmdSortOrder.PerformClick()
+            If insideDragSort Then frm.cmdSort.PerformClick() Else frm.cmdSortOrder.PerformClick()
+            shown = Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataGridViewRow)(frm.DataGridView1.Rows), Function(r) CStr(r.Cells(3).Value)))
             frm.Close()
         End Using
+        Assert.Equal({"001a.jpg", "002b.jpg", "003c.jpg"}, shown)
         Assert.Equal({"001a.jpg", "002b.jpg", "003c.jpg"}, Column("FileNameE"))
         Assert.Equal({"001a.jpg", "002b.jpg", "003c.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+    End Sub
+
+    <Fact>
+    Public Sub SwitchingOnSortingSavesThePhotosIntoTheDeliveryFolder()
+        Dim folder As String = Path.GetDirectoryName(IndexTests.WriteIndex("業務管理", "市道改良設計", "K2020-04").Replace("\", "/"))
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001既存.jpg")
+        File.WriteAllText(folder & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & Record("001既存.jpg") & "</photodata>", SJIS)
+        IndexTests.OpenFromRecentList(New Dialogs(DialogResult.OK) With {.OnMainWindow = Sub()
+                                                                                            ChildL1.cmdPhotoXML.PerformClick()
+                                                                                            FolderTests.Drop(IndexTests.AppForms.FrmPhotoPIC.DataGridView1, Photos("a.jpg", "b.jpg"))
+                                                                                            ChildL1.cmdPhotoMODE.PerformClick()
+                                                                                        End Sub})
+        IS_MODE_PHOTO_VIEW = True
+        Assert.Equal({"001既存.jpg", "002a.jpg", "003b.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+        Dim xml As String = File.ReadAllText(folder & "/写真/写真管理.xml", SJIS)
+        Assert.Contains("<写真ファイル名>001既存.jpg</写真ファイル名>", xml)
+        Assert.Contains("<写真ファイル名>003b.jpg</写真ファイル名>", xml)
+    End Sub
+
+    <Fact>
+    Public Sub RepresentativeTicksAreDrawnAndSaved()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001代表.jpg")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002他.jpg")
+        Dim cells As New List(Of String)
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001代表.jpg").Replace("<代表写真>0", "<代表写真>1") & Record("002他.jpg"))
+            frm.Width = 1300
+            With frm.DataGridView1
+                .CurrentCell = .Item(4, 0)
+                Using whole As New Drawing.Bitmap(.Width, .Height)
+                    .DrawToBitmap(whole, New Drawing.Rectangle(0, 0, .Width, .Height))
+                    For row = 0 To 1
+                        ' The middle of the check box, where a tick is drawn.
+                        Dim box As Drawing.Rectangle = .GetCellDisplayRectangle(14, row, True)
+                        cells.Add(String.Join(",", Linq.Enumerable.Select(Linq.Enumerable.Range(0, 36),
+                                                                        Function(i) whole.GetPixel(box.X + box.Width \ 2 - 3 + i Mod 6, box.Y + box.Height \ 2 - 3 + i \ 6).ToArgb())))
+                    Next
+                End Using
+            End With
+            frm.MakeXML_D_Photo_Save()
+            frm.Close()
+        End Using
+        Assert.NotEqual(cells(0), cells(1))
+        Dim xml As String = File.ReadAllText(folder & "/写真/写真管理.xml", SJIS)
+        Assert.Matches("(?s)001代表\.jpg<.*<代表写真>1</代表写真>.*002他\.jpg<.*<代表写真>0</代表写真>", xml)
     End Sub
 
     <Fact>
