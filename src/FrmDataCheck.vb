@@ -543,8 +543,9 @@ Public Class FrmDataCheck
             ' Only files directly in the folder are examined. The two tests below run
             ' independently, so one file can add two rows with the same message.
             For Each MyFile In System.IO.Directory.GetFiles(GetDelPhotoFolderPath(SubFolder.PHOTO_PIC))
-                ' The characters at positions 2 and 3 of the file name must pass IsNumeric.
-                If IsNumeric(System.IO.Path.GetFileName(MyFile).Substring(1, 2)) = False Then
+                ' The characters at positions 2 and 3 of the file name must pass IsNumeric. Mid
+                ' gives a shorter name fewer characters, or none, which fail too.
+                If IsNumeric(Mid(System.IO.Path.GetFileName(MyFile), 2, 2)) = False Then
                     MyMsg = "ファイル名称が正しくありません：" & System.IO.Path.GetFileName(MyFile) & "。写真ファイルフォルダにJPG形式以外のファイルが格納されていないか、ファイル名称の先頭部分が数値になっているか確認してください。"
                     DrawDataGridView(MyCode, MyMsg)
                 End If

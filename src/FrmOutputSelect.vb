@@ -17,28 +17,26 @@ Public Class FrmOutputSelect
                 FrmDataCheck.ShowDialog()
             ElseIf optDiscDivide.Checked Then
                 'データが保存されていない場合、保存を促す（保存しなかったら終了）
-                If IS_MODE_COPY Then
-                    ' The divide form opens only on this path: copy mode, a closed XML folder, and
-                    ' a Yes answer.
-                    If IsXMLfolderOpen() = False Then
-                        Dim msgres = MessageBox.Show("データ分割出力の前に現在のデータを保存する必要があります。" & vbCrLf & _
-                                                     "保存しますか？", _
-                                                     "データの保存", _
-                                                     MessageBoxButtons.YesNo, _
-                                                     MessageBoxIcon.Warning)
-                        If msgres = Windows.Forms.DialogResult.Yes Then
-                            'データを保存してから一時フォルダにコピー
-                            SaveDataAll()
-                            CopyFromTemporaryFolder()
-                            MessageBox.Show("データを保存しました。", _
-                                                     "データの保存", _
-                                                     MessageBoxButtons.OK, _
-                                                     MessageBoxIcon.Information)
+                ' The divide form opens only on this path: a closed XML folder (always so in direct
+                ' mode) and a Yes answer. Only copy mode writes the working copy back.
+                If IsXMLfolderOpen() = False Then
+                    Dim msgres = MessageBox.Show("データ分割出力の前に現在のデータを保存する必要があります。" & vbCrLf & _
+                                                 "保存しますか？", _
+                                                 "データの保存", _
+                                                 MessageBoxButtons.YesNo, _
+                                                 MessageBoxIcon.Warning)
+                    If msgres = Windows.Forms.DialogResult.Yes Then
+                        'データを保存してから一時フォルダにコピー
+                        SaveDataAll()
+                        If IS_MODE_COPY Then CopyFromTemporaryFolder()
+                        MessageBox.Show("データを保存しました。", _
+                                                 "データの保存", _
+                                                 MessageBoxButtons.OK, _
+                                                 MessageBoxIcon.Information)
 
-                            ' This runs after the save and the copy, so the divide starts from
-                            ' saved data.
-                            FrmDiscDivide.ShowDialog()
-                        End If
+                        ' This runs after the save and the copy, so the divide starts from
+                        ' saved data.
+                        FrmDiscDivide.ShowDialog()
                     End If
                 End If
             ElseIf optCDLabel.Checked Then

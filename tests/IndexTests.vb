@@ -123,10 +123,11 @@ Public Class IndexTests
         End Using
     End Sub
 
-    ''' <summary>Double-clicks the first recent file on a new start screen.</summary>
-    Friend Shared Sub OpenFromRecentList(ByVal dialogs As Dialogs)
+    ''' <summary>Double-clicks the first recent file on a new start screen, in copy mode or in direct mode.</summary>
+    Friend Shared Sub OpenFromRecentList(ByVal dialogs As Dialogs, Optional ByVal direct As Boolean = False)
         AppForms.FrmStart = Nothing
         AppForms.FrmStart.Show()
+        If direct Then AppForms.FrmStart.RadioButton2.Checked = True
         DoubleClickRecentFile(dialogs)
     End Sub
 
