@@ -264,8 +264,7 @@ Public MustInherit Class FrmCommonFolder
 
                 ' The "open" verb uses the file association. With no associated application, Start
                 ' throws the Win32Exception caught below.
-                myProcess.StartInfo.FileName = myprocessPath
-                myProcess.StartInfo.Verb = "open"
+                SetOpenFile(myProcess.StartInfo, myprocessPath)
                 myProcess.Start()
             End If
         Catch ex As Win32Exception

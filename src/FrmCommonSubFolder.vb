@@ -425,10 +425,9 @@ Public MustInherit Class FrmCommonSubFolder
 
                 'ShellEXcuteで開く
                 '引数にフルパスを指定
-                _prs.StartInfo.FileName = fname
                 ' The "open" verb goes through ShellExecute, which Process uses by default on .NET
                 ' Framework.
-                _prs.StartInfo.Verb = "open"
+                SetOpenFile(_prs.StartInfo, fname)
                 _prs.Start()
 
             End If

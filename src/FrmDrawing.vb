@@ -1041,8 +1041,7 @@ Public Class FrmDrawing
                     Exit Sub
                 End If
 
-                myProcess.StartInfo.FileName = FileName
-                myProcess.StartInfo.Verb = "open"
+                SetOpenFile(myProcess.StartInfo, FileName)
                 myProcess.Start()
 
             End If
@@ -1453,8 +1452,7 @@ Public Class FrmDrawing
                     Exit Sub
                 End If
 
-                myProcess.StartInfo.FileName = FileName
-                myProcess.StartInfo.Verb = "open"
+                SetOpenFile(myProcess.StartInfo, FileName)
                 myProcess.Start()
 
 

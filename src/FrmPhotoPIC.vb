@@ -1260,8 +1260,7 @@ Public Class FrmPhotoPIC
 
                 If System.IO.File.Exists(MyPath) = True Then
                     ' The shell "open" verb starts the program associated with the file type.
-                    MyPro.StartInfo.FileName = MyPath
-                    MyPro.StartInfo.Verb = "open"
+                    SetOpenFile(MyPro.StartInfo, MyPath)
                     MyPro.Start()
                     MyPro.Dispose()
                 End If
@@ -1972,8 +1971,7 @@ Public Class FrmPhotoPIC
                 End If
 
                 If System.IO.File.Exists(MyPath) = True Then
-                    MyPro.StartInfo.FileName = MyPath
-                    MyPro.StartInfo.Verb = "open"
+                    SetOpenFile(MyPro.StartInfo, MyPath)
                     MyPro.Start()
                     MyPro.Dispose()
                 End If

@@ -445,8 +445,7 @@ Public Class FrmPhotoPicSort
                     If File.Exists(pas) Then
 
                         ' myProcess のプロパティを設定
-                        myProcess.StartInfo.FileName = pas
-                        myProcess.StartInfo.Verb = "open"
+                        SetOpenFile(myProcess.StartInfo, pas)
 
                         ' myProcess の処理開始
                         myProcess.Start()

@@ -597,6 +597,20 @@ Module Module1
     End Function
 
     ''' <summary>
+    ''' Sets a process to open a file with its associated program: the shell's "open" verb, or on
+    ''' Unix, where Mono would run the file itself, the desktop's opener xdg-open.
+    ''' </summary>
+    Public Sub SetOpenFile(ByVal info As ProcessStartInfo, ByVal fileName As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            info.FileName = "xdg-open"
+            info.Arguments = """" & Path.GetFullPath(fileName) & """"
+        Else
+            info.FileName = fileName
+            info.Verb = "open"
+        End If
+    End Sub
+
+    ''' <summary>
     ''' 指定されたフォルダーが空かどうかを調べる
     ''' </summary>
     ''' <param name="dir">調べるフォルダー</param>

@@ -106,6 +106,19 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub ViewOpensTheFileWithTheDesktopsOpener()
+        Dim stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs"))
+        Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        OpenDirect("業務管理")
+        Using dialogs As New Dialogs(), frm As New FrmReport()
+            frm.Show()
+            Drop(frm.DataGridView1, Sources("見積 1.pdf"))
+            ClickCell(frm.DataGridView1, 0, 0)
+            Assert.Empty(dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FoldersAreAddedAndDeletedOnTheOtherFilesScreen()
         Dim folder As String = OpenDirect("工事管理")
         Dim source As String = Path.GetDirectoryName(Sources("図.txt")(0))
