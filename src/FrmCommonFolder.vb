@@ -195,11 +195,11 @@ Public MustInherit Class FrmCommonFolder
     ByVal e As System.Windows.Forms.DragEventArgs) _
     Handles DataGridView1.DragOver
 
-        ' When the source allows Move, this replaces the Copy effect set in DragEnter. The drop
-        ' handler copies either way.
-        If (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
-            '操作をMoveにする
-            e.Effect = DragDropEffects.Move
+        ' The drop handler copies, so a drop that DragEnter accepted stays a Copy and a refused
+        ' one stays refused.
+        If e.Effect <> DragDropEffects.None AndAlso (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
+            '操作をCopyにする
+            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
@@ -219,8 +219,14 @@ Public MustInherit Class FrmCommonFolder
             If fileInfo.Exists = False Then
                 System.IO.Directory.CreateDirectory(fileInfo.FullName)
             End If
-            System.IO.File.Copy(srcFilePath, destFilePath, True)
-            Call ChangeAttribute_ReadOnly_To_Normal(destFilePath)
+            Try
+                System.IO.File.Copy(srcFilePath, destFilePath, True)
+                Call ChangeAttribute_ReadOnly_To_Normal(destFilePath)
+            Catch ex As Exception
+                MessageBox.Show("ファイルの登録に失敗しました。", "ファイルのコピー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                'SetFileで追加した行を取り消す
+                DataGridView1.Rows.RemoveAt(DataGridView1.RowCount - 1)
+            End Try
         End If
     End Sub
 

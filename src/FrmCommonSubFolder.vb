@@ -277,7 +277,7 @@ Public MustInherit Class FrmCommonSubFolder
             For i = 0 To fileNames.Length - 1
                 If System.IO.File.Exists(fileNames(i)) = False Then
                     ' Leaving e.Effect unset refuses the drop when any path is not an existing
-                    ' file, unless DragOver later sets Move.
+                    ' file; DragOver keeps that refusal.
                     Exit Sub
                 End If
             Next i
@@ -295,9 +295,9 @@ Public MustInherit Class FrmCommonSubFolder
     ''' <param name="e">イベントのデータ</param>
     Private Sub DataGridView1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragOver
         '許可されている効果を調べる
-        If (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
-            'Moveが許可されていれば、Moveとする
-            e.Effect = DragDropEffects.Move
+        If e.Effect <> DragDropEffects.None AndAlso (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
+            'Copyが許可されていれば、Copyとする
+            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
@@ -336,6 +336,8 @@ Public MustInherit Class FrmCommonSubFolder
             Catch ex As Exception
                 'すでに同じ名前のファイルなどが存在する場合.
                 MessageBox.Show("ファイルの登録に失敗しました。", "ファイルのコピー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                'SetFileで追加した行を取り消す
+                DataGridView1.Rows.RemoveAt(DataGridView1.RowCount - 1)
             End Try
 
         End If
@@ -371,7 +373,13 @@ Public MustInherit Class FrmCommonSubFolder
             '第1引数 コピーするフォルダのパス
             '第2引数 コピー先のフォルダのパス
             '第3引数 コピー先に同じ名前のファイルがある場合、上書きするか（省略可）
-            fso.CopyFolder(srcFilePath, strFullPath, True)
+            Try
+                fso.CopyFolder(srcFilePath, strFullPath, True)
+            Catch ex As Exception
+                MessageBox.Show("フォルダの登録に失敗しました。", "フォルダのコピー", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                'SetFileで追加した行を取り消す
+                DataGridView1.Rows.RemoveAt(DataGridView1.RowCount - 1)
+            End Try
 
         End If
 

@@ -473,8 +473,8 @@ Public Class FrmDataCheck
 
         Dim DtdFileName As String = GetDtdFileName()
 
-        ' Root is taken from xmlDoc once, before either mode block. The index document must
-        ' therefore be loaded before this form opens.
+        ' Root is taken from xmlDoc once, before either mode block. With no document loaded every
+        ' tag below reads as empty.
         Dim Root As Xml.XmlElement = xmlDoc.DocumentElement
         Dim Keiyaku_No As String                '契約番号
         Dim Gyomu_Name As String                '業務名称
@@ -631,10 +631,9 @@ Public Class FrmDataCheck
             ' rest of the method.
             myLength = 0
             i = 0
-            ' Every tag read in this block must exist in the index document. Item(0) gives Nothing
-            ' for a tag that is absent, reading InnerText from Nothing throws, and DataCheck has
-            ' no handler of its own.
-            Keiyaku_No = Root.GetElementsByTagName("契約番号").Item(0).InnerText
+            ' Item(0) gives Nothing for a tag that is absent from the index document, which is then
+            ' read as empty and reported as not entered where the tag is required.
+            Keiyaku_No = Root?.GetElementsByTagName("契約番号").Item(0)?.InnerText & ""
             If Keiyaku_No.Length = 0 Then
                 MyCode = "DX100"
                 MyMsg = "契約番号が入力されていません。"
@@ -651,7 +650,7 @@ Public Class FrmDataCheck
 
             '業務名称
             '20201111追加：半角スペース禁止処理追加
-            Gyomu_Name = Root.GetElementsByTagName("業務名称").Item(0).InnerText
+            Gyomu_Name = Root?.GetElementsByTagName("業務名称").Item(0)?.InnerText & ""
             If Gyomu_Name.Length = 0 Then
                 MyCode = "DX110"
                 MyMsg = "業務名称が入力されていません。"
@@ -668,7 +667,7 @@ Public Class FrmDataCheck
 
             '住所
             'v2020-04追加：全角スペース禁止処理追加
-            Jusho = Root.GetElementsByTagName("住所").Item(0).InnerText
+            Jusho = Root?.GetElementsByTagName("住所").Item(0)?.InnerText & ""
             If Jusho.Length = 0 Then
                 MyCode = "DX120"
                 MyMsg = "住所が入力されていません。"
@@ -684,7 +683,7 @@ Public Class FrmDataCheck
             End If
 
             '履行期間-着手
-            Start_Date = Root.GetElementsByTagName("履行期間-着手").Item(0).InnerText
+            Start_Date = Root?.GetElementsByTagName("履行期間-着手").Item(0)?.InnerText & ""
             If Start_Date.Length = 0 Then
                 MyCode = "DX130"
                 MyMsg = "履行期間-着手が入力されていません。"
@@ -700,7 +699,7 @@ Public Class FrmDataCheck
             End If
 
             '履行期間-完了
-            End_Date = Root.GetElementsByTagName("履行期間-完了").Item(0).InnerText
+            End_Date = Root?.GetElementsByTagName("履行期間-完了").Item(0)?.InnerText & ""
             If End_Date.Length = 0 Then
                 MyCode = "DX140"
                 MyMsg = "履行期間-完了が入力されていません。"
@@ -716,7 +715,7 @@ Public Class FrmDataCheck
             End If
 
             '西側境界座標経度
-            Startpos_Latitude = Root.GetElementsByTagName("西側境界座標経度").Item(0).InnerText
+            Startpos_Latitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
             ' Coordinates must be 1 to 8 ASCII digits. There is no lower bound beyond being
             ' non-empty.
             If Startpos_Latitude.Length = 0 Then
@@ -734,7 +733,7 @@ Public Class FrmDataCheck
             End If
 
             '東側境界座標経度
-            Endpos_Latitude = Root.GetElementsByTagName("東側境界座標経度").Item(0).InnerText
+            Endpos_Latitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
             If Endpos_Latitude.Length = 0 Then
                 MyCode = "DX310"
                 MyMsg = "東側境界座標経度が入力されていません。"
@@ -750,7 +749,7 @@ Public Class FrmDataCheck
             End If
 
             '北側境界座標緯度
-            Startpos_Longitude = Root.GetElementsByTagName("北側境界座標緯度").Item(0).InnerText
+            Startpos_Longitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
             If Startpos_Longitude.Length = 0 Then
                 MyCode = "DX320"
                 MyMsg = "北側境界座標経度が入力されていません。"
@@ -766,7 +765,7 @@ Public Class FrmDataCheck
             End If
 
             '南側境界座標緯度
-            Endpos_Longitude = Root.GetElementsByTagName("南側境界座標緯度").Item(0).InnerText
+            Endpos_Longitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
             If Endpos_Longitude.Length = 0 Then
                 MyCode = "DX330"
                 MyMsg = "南側境界座標経度が入力されていません。"
@@ -782,7 +781,7 @@ Public Class FrmDataCheck
             End If
 
             '施設名称（ｃｖ名称）：禁則文字が入っていたらエラー
-            Gyomu_Kasetsu = Root.GetElementsByTagName("施設名称").Item(0).InnerText
+            Gyomu_Kasetsu = Root?.GetElementsByTagName("施設名称").Item(0)?.InnerText & ""
             ' 施設名称 has no empty test, so it is optional. It is checked only for forbidden
             ' characters and length.
             If CheckKinsoku(Gyomu_Kasetsu) = False Then
@@ -797,7 +796,7 @@ Public Class FrmDataCheck
 
             '発注部課
             '20201111追加：半角スペース禁止処理追加
-            Buka_Name = Root.GetElementsByTagName("発注部署名").Item(0).InnerText
+            Buka_Name = Root?.GetElementsByTagName("発注部署名").Item(0)?.InnerText & ""
             If Buka_Name.Length = 0 Then
                 MyCode = "DX500"
                 MyMsg = "発注部署名が入力されていません。"
@@ -814,7 +813,7 @@ Public Class FrmDataCheck
 
             '受注者名
             '20201111追加：半角スペース禁止処理追加
-            Contractor = Root.GetElementsByTagName("受注者名").Item(0).InnerText
+            Contractor = Root?.GetElementsByTagName("受注者名").Item(0)?.InnerText & ""
             If Contractor.Length = 0 Then
                 MyCode = "DX600"
                 MyMsg = "受注者名が入力されていません。"
@@ -830,7 +829,7 @@ Public Class FrmDataCheck
             End If
 
             '主な業務の内容
-            First_Date = Root.GetElementsByTagName("主な業務の内容").Item(0).InnerText
+            First_Date = Root?.GetElementsByTagName("主な業務の内容").Item(0)?.InnerText & ""
             ' First_Date holds 主な業務の内容 in this block, which must be a single ASCII digit. The C
             ' block reuses the same variable for 発注年度.
             If First_Date.Length = 0 Then
@@ -848,7 +847,7 @@ Public Class FrmDataCheck
             End If
 
             'v2020-04追加：業務分野コード
-            Gyomu_Class = Root.GetElementsByTagName("業務分野コード").Item(0).InnerText
+            Gyomu_Class = Root?.GetElementsByTagName("業務分野コード").Item(0)?.InnerText & ""
             ' The business field code must be exactly seven ASCII digits: six or eight give DX711.
             If Gyomu_Class.Length = 0 Then
                 MyCode = "DX710"
@@ -865,7 +864,7 @@ Public Class FrmDataCheck
             End If
 
             '20201111追加:業務概要追加
-            Gyomu_Detail = Root.GetElementsByTagName("業務概要").Item(0).InnerText
+            Gyomu_Detail = Root?.GetElementsByTagName("業務概要").Item(0)?.InnerText & ""
             If Gyomu_Detail.Length = 0 Then
                 MyCode = "DX720"
                 MyMsg = "業務概要が入力されていません。"
@@ -881,7 +880,7 @@ Public Class FrmDataCheck
             End If
 
             '事業種別
-            Class1 = Root.GetElementsByTagName("事業種別").Item(0).InnerText
+            Class1 = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
             If Class1.Length = 0 Then
                 MyCode = "DX800"
                 MyMsg = "事業種別が入力されていません。"
@@ -900,7 +899,7 @@ Public Class FrmDataCheck
             'ここから任意項目
             '-----------------------------------------------------------------------------
             'v2020-04追加：数値1～10は半角数字と制限を掛けるが任意項目
-            Gyomu_Item(1) = Root.GetElementsByTagName("数値1").Item(0).InnerText
+            Gyomu_Item(1) = Root?.GetElementsByTagName("数値1").Item(0)?.InnerText & ""
             ' The numeric items are optional. An empty value skips both tests. Otherwise 1 to 16
             ' ASCII digits pass and 17 give the 1-suffixed code.
             If Gyomu_Item(1).Length > 0 Then
@@ -915,7 +914,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(2) = Root.GetElementsByTagName("数値2").Item(0).InnerText
+            Gyomu_Item(2) = Root?.GetElementsByTagName("数値2").Item(0)?.InnerText & ""
             If Gyomu_Item(2).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(2), "^[0-9]+$") = False Then
                     MyCode = "DX912"
@@ -928,7 +927,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(3) = Root.GetElementsByTagName("数値3").Item(0).InnerText
+            Gyomu_Item(3) = Root?.GetElementsByTagName("数値3").Item(0)?.InnerText & ""
             If Gyomu_Item(3).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(3), "^[0-9]+$") = False Then
                     MyCode = "DX922"
@@ -941,7 +940,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(4) = Root.GetElementsByTagName("数値4").Item(0).InnerText
+            Gyomu_Item(4) = Root?.GetElementsByTagName("数値4").Item(0)?.InnerText & ""
             If Gyomu_Item(4).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(4), "^[0-9]+$") = False Then
                     MyCode = "DX932"
@@ -954,7 +953,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(5) = Root.GetElementsByTagName("数値5").Item(0).InnerText
+            Gyomu_Item(5) = Root?.GetElementsByTagName("数値5").Item(0)?.InnerText & ""
             If Gyomu_Item(5).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(5), "^[0-9]+$") = False Then
                     MyCode = "DX942"
@@ -967,7 +966,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(6) = Root.GetElementsByTagName("数値6").Item(0).InnerText
+            Gyomu_Item(6) = Root?.GetElementsByTagName("数値6").Item(0)?.InnerText & ""
             If Gyomu_Item(6).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(6), "^[0-9]+$") = False Then
                     MyCode = "DX952"
@@ -980,7 +979,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(7) = Root.GetElementsByTagName("数値7").Item(0).InnerText
+            Gyomu_Item(7) = Root?.GetElementsByTagName("数値7").Item(0)?.InnerText & ""
             If Gyomu_Item(7).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(7), "^[0-9]+$") = False Then
                     MyCode = "DX962"
@@ -993,7 +992,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(8) = Root.GetElementsByTagName("数値8").Item(0).InnerText
+            Gyomu_Item(8) = Root?.GetElementsByTagName("数値8").Item(0)?.InnerText & ""
             If Gyomu_Item(8).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(8), "^[0-9]+$") = False Then
                     MyCode = "DX972"
@@ -1006,7 +1005,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(9) = Root.GetElementsByTagName("数値9").Item(0).InnerText
+            Gyomu_Item(9) = Root?.GetElementsByTagName("数値9").Item(0)?.InnerText & ""
             If Gyomu_Item(9).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(9), "^[0-9]+$") = False Then
                     MyCode = "DX982"
@@ -1019,7 +1018,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(10) = Root.GetElementsByTagName("数値10").Item(0).InnerText
+            Gyomu_Item(10) = Root?.GetElementsByTagName("数値10").Item(0)?.InnerText & ""
             If Gyomu_Item(10).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(10), "^[0-9]+$") = False Then
                     MyCode = "DX992"
@@ -1036,7 +1035,7 @@ Public Class FrmDataCheck
             'v2020-04追加：文字列1～10は半角と全角制限を掛けるが任意項目△
             '20201111追加:全半角制限外し
             'v2020-04追加：文字列1～10
-            Gyomu_Strings(1) = Root.GetElementsByTagName("文字列A").Item(0).InnerText
+            Gyomu_Strings(1) = Root?.GetElementsByTagName("文字列A").Item(0)?.InnerText & ""
             ' The string items have no empty test. An empty value passes unless CheckKinsoku
             ' rejects it.
             If CheckKinsoku(Gyomu_Strings(1)) = False Then
@@ -1049,7 +1048,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(2) = Root.GetElementsByTagName("文字列B").Item(0).InnerText
+            Gyomu_Strings(2) = Root?.GetElementsByTagName("文字列B").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(2)) = False Then
                 MyCode = "DXA12"
                 MyMsg = "文字列Ｂに禁止文字が含まれています。"
@@ -1060,7 +1059,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(3) = Root.GetElementsByTagName("文字列C").Item(0).InnerText
+            Gyomu_Strings(3) = Root?.GetElementsByTagName("文字列C").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(3)) = False Then
                 MyCode = "DXA22"
                 MyMsg = "文字列Ｃに禁止文字が含まれています。"
@@ -1071,7 +1070,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(4) = Root.GetElementsByTagName("文字列D").Item(0).InnerText
+            Gyomu_Strings(4) = Root?.GetElementsByTagName("文字列D").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(4)) = False Then
                 MyCode = "DXA32"
                 MyMsg = "文字列Ｄに禁止文字が含まれています。"
@@ -1082,7 +1081,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(5) = Root.GetElementsByTagName("文字列E").Item(0).InnerText
+            Gyomu_Strings(5) = Root?.GetElementsByTagName("文字列E").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(5)) = False Then
                 MyCode = "DXA42"
                 MyMsg = "文字列Ｅに禁止文字が含まれています。"
@@ -1093,7 +1092,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(6) = Root.GetElementsByTagName("文字列F").Item(0).InnerText
+            Gyomu_Strings(6) = Root?.GetElementsByTagName("文字列F").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(6)) = False Then
                 MyCode = "DXA52"
                 MyMsg = "文字列Ｆに禁止文字が含まれています。"
@@ -1104,7 +1103,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(7) = Root.GetElementsByTagName("文字列G").Item(0).InnerText
+            Gyomu_Strings(7) = Root?.GetElementsByTagName("文字列G").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(7)) = False Then
                 MyCode = "DXA62"
                 MyMsg = "文字列Ｇに禁止文字が含まれています。"
@@ -1115,7 +1114,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(8) = Root.GetElementsByTagName("文字列H").Item(0).InnerText
+            Gyomu_Strings(8) = Root?.GetElementsByTagName("文字列H").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(8)) = False Then
                 MyCode = "DXA72"
                 MyMsg = "文字列Ｈに禁止文字が含まれています。"
@@ -1126,7 +1125,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(9) = Root.GetElementsByTagName("文字列I").Item(0).InnerText
+            Gyomu_Strings(9) = Root?.GetElementsByTagName("文字列I").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(9)) = False Then
                 MyCode = "DXA82"
                 MyMsg = "文字列Ｉに禁止文字が含まれています。"
@@ -1137,7 +1136,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(10) = Root.GetElementsByTagName("文字列J").Item(0).InnerText
+            Gyomu_Strings(10) = Root?.GetElementsByTagName("文字列J").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(10)) = False Then
                 MyCode = "DXA92"
                 MyMsg = "文字列Ｊに禁止文字が含まれています。"
@@ -1149,7 +1148,7 @@ Public Class FrmDataCheck
             End If
 
             '予備
-            Gyomu_Yobi = Root.GetElementsByTagName("予備").Item(0).InnerText
+            Gyomu_Yobi = Root?.GetElementsByTagName("予備").Item(0)?.InnerText & ""
             ' The spare field follows the same rules as the string items: no empty test, a
             ' forbidden-character test and a 254 limit.
             If CheckKinsoku(Gyomu_Yobi) = False Then
@@ -1176,7 +1175,7 @@ Public Class FrmDataCheck
             End If
 
             '発注年度
-            First_Date = Root.GetElementsByTagName("発注年度").Item(0).InnerText
+            First_Date = Root?.GetElementsByTagName("発注年度").Item(0)?.InnerText & ""
             ' The order year must be present, all ASCII digits, exactly four long, and within the
             ' numeric bounds below. The tests stop at the first one that fails.
             If First_Date.Length = 0 Then
@@ -1198,7 +1197,7 @@ Public Class FrmDataCheck
             End If
 
             '契約番号
-            Keiyaku_No = Root.GetElementsByTagName("契約番号").Item(0).InnerText
+            Keiyaku_No = Root?.GetElementsByTagName("契約番号").Item(0)?.InnerText & ""
             If Keiyaku_No.Length = 0 Then
                 MyCode = "CX110"
                 MyMsg = "契約番号が入力されていません。"
@@ -1214,7 +1213,7 @@ Public Class FrmDataCheck
             End If
             '工事名称
             '20201111追加：半角スペース禁止処理追加
-            Kouji_Name = Root.GetElementsByTagName("工事名称").Item(0).InnerText
+            Kouji_Name = Root?.GetElementsByTagName("工事名称").Item(0)?.InnerText & ""
             If Kouji_Name.Length = 0 Then
                 MyCode = "CX120"
                 MyMsg = "工事名称が入力されていません。"
@@ -1230,7 +1229,7 @@ Public Class FrmDataCheck
             End If
 
             '工事分野
-            Kouji_Class1 = Root.GetElementsByTagName("工事分野").Item(0).InnerText
+            Kouji_Class1 = Root?.GetElementsByTagName("工事分野").Item(0)?.InnerText & ""
             If Kouji_Class1.Length = 0 Then
                 MyCode = "CX130"
                 MyMsg = "工事分野が入力されていません。"
@@ -1246,7 +1245,7 @@ Public Class FrmDataCheck
             End If
 
             '工事業種
-            Kouji_Class2 = Root.GetElementsByTagName("工事業種").Item(0).InnerText
+            Kouji_Class2 = Root?.GetElementsByTagName("工事業種").Item(0)?.InnerText & ""
             If Kouji_Class2.Length = 0 Then
                 MyCode = "CX140"
                 MyMsg = "工事業種が入力されていません。"
@@ -1263,7 +1262,7 @@ Public Class FrmDataCheck
 
             '工事場所
             '20201111追加：半角スペース禁止処理追加
-            Jusho = Root.GetElementsByTagName("住所").Item(0).InnerText
+            Jusho = Root?.GetElementsByTagName("住所").Item(0)?.InnerText & ""
             ' This reads the same 住所 tag as the D block but reports CX codes.
             If Jusho.Length = 0 Then
                 MyCode = "CX200"
@@ -1280,7 +1279,7 @@ Public Class FrmDataCheck
             End If
 
             '工期開始日
-            Kouji_Start_Date = Root.GetElementsByTagName("工期開始日").Item(0).InnerText
+            Kouji_Start_Date = Root?.GetElementsByTagName("工期開始日").Item(0)?.InnerText & ""
             ' The construction period dates follow the same rule as the D-mode period dates: ten
             ' characters of digits and hyphens.
             If Kouji_Start_Date.Length = 0 Then
@@ -1298,7 +1297,7 @@ Public Class FrmDataCheck
             End If
 
             '工期終了日
-            Kouji_End_Date = Root.GetElementsByTagName("工期終了日").Item(0).InnerText
+            Kouji_End_Date = Root?.GetElementsByTagName("工期終了日").Item(0)?.InnerText & ""
             If Kouji_End_Date.Length = 0 Then
                 MyCode = "CX220"
                 MyMsg = "工期終了日が入力されていません。"
@@ -1315,7 +1314,7 @@ Public Class FrmDataCheck
 
             '工事内容
             'v2020-04追加：全角スペース禁止処理追加
-            Gyomu_Detail = Root.GetElementsByTagName("工事内容").Item(0).InnerText
+            Gyomu_Detail = Root?.GetElementsByTagName("工事内容").Item(0)?.InnerText & ""
             If Gyomu_Detail.Length = 0 Then
                 MyCode = "CX230"
                 MyMsg = "工事内容が入力されていません。"
@@ -1331,7 +1330,7 @@ Public Class FrmDataCheck
             End If
 
             '西側境界座標
-            Startpos_Latitude = Root.GetElementsByTagName("西側境界座標経度").Item(0).InnerText
+            Startpos_Latitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
             If Startpos_Latitude.Length = 0 Then
                 MyCode = "CX400"
                 MyMsg = "西側境界座標経度が入力されていません。"
@@ -1347,7 +1346,7 @@ Public Class FrmDataCheck
             End If
 
             '東側境界座標
-            Endpos_Latitude = Root.GetElementsByTagName("東側境界座標経度").Item(0).InnerText
+            Endpos_Latitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
             If Endpos_Latitude.Length = 0 Then
                 MyCode = "CX410"
                 MyMsg = "東側境界座標経度が入力されていません。"
@@ -1363,7 +1362,7 @@ Public Class FrmDataCheck
             End If
 
             '北側境界座標緯度
-            Startpos_Longitude = Root.GetElementsByTagName("北側境界座標緯度").Item(0).InnerText
+            Startpos_Longitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
             If Startpos_Longitude.Length = 0 Then
                 MyCode = "CX420"
                 MyMsg = "北側境界座標経度が入力されていません。"
@@ -1379,7 +1378,7 @@ Public Class FrmDataCheck
             End If
 
             '南側境界座標緯度
-            Endpos_Longitude = Root.GetElementsByTagName("南側境界座標緯度").Item(0).InnerText
+            Endpos_Longitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
             If Endpos_Longitude.Length = 0 Then
                 MyCode = "CX430"
                 MyMsg = "南側境界座標経度が入力されていません。"
@@ -1395,7 +1394,7 @@ Public Class FrmDataCheck
             End If
 
             '施設名称
-            Kouji_Kasetsu = Root.GetElementsByTagName("施設名称").Item(0).InnerText
+            Kouji_Kasetsu = Root?.GetElementsByTagName("施設名称").Item(0)?.InnerText & ""
             ' As in the D block, 施設名称 is optional and is checked only for forbidden characters and
             ' length.
             If CheckKinsoku(Kouji_Kasetsu) = False Then
@@ -1409,7 +1408,7 @@ Public Class FrmDataCheck
             End If
 
             '発注部課
-            Buka_Name = Root.GetElementsByTagName("発注部署名").Item(0).InnerText
+            Buka_Name = Root?.GetElementsByTagName("発注部署名").Item(0)?.InnerText & ""
             If Buka_Name.Length = 0 Then
                 MyCode = "CX600"
                 MyMsg = "発注部署名が入力されていません。"
@@ -1426,7 +1425,7 @@ Public Class FrmDataCheck
 
             '請負者名
             '20201111追加：半角スペース禁止処理追加
-            Contractor = Root.GetElementsByTagName("請負者名").Item(0).InnerText
+            Contractor = Root?.GetElementsByTagName("請負者名").Item(0)?.InnerText & ""
             If Contractor.Length = 0 Then
                 MyCode = "CX700"
                 MyMsg = "請負者名が入力されていません。"
@@ -1442,7 +1441,7 @@ Public Class FrmDataCheck
             End If
 
             '事業種別
-            Class1 = Root.GetElementsByTagName("事業種別").Item(0).InnerText
+            Class1 = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
             ' 事業種別 must be a single ASCII digit in both modes.
             If Class1.Length = 0 Then
                 MyCode = "CX800"
@@ -1462,7 +1461,7 @@ Public Class FrmDataCheck
             'ここから任意項目
             '-----------------------------------------------------------------------------
             'v2020-04追加：数値1～10は半角数字と制限を掛けるが任意項目
-            Gyomu_Item(1) = Root.GetElementsByTagName("数値1").Item(0).InnerText
+            Gyomu_Item(1) = Root?.GetElementsByTagName("数値1").Item(0)?.InnerText & ""
             ' These optional numeric items follow the D-mode rules, with CX codes.
             If Gyomu_Item(1).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(1), "^[0-9]+$") = False Then
@@ -1476,7 +1475,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(2) = Root.GetElementsByTagName("数値2").Item(0).InnerText
+            Gyomu_Item(2) = Root?.GetElementsByTagName("数値2").Item(0)?.InnerText & ""
             If Gyomu_Item(2).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(2), "^[0-9]+$") = False Then
                     MyCode = "CX912"
@@ -1489,7 +1488,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(3) = Root.GetElementsByTagName("数値3").Item(0).InnerText
+            Gyomu_Item(3) = Root?.GetElementsByTagName("数値3").Item(0)?.InnerText & ""
             If Gyomu_Item(3).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(3), "^[0-9]+$") = False Then
                     MyCode = "CX922"
@@ -1502,7 +1501,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(4) = Root.GetElementsByTagName("数値4").Item(0).InnerText
+            Gyomu_Item(4) = Root?.GetElementsByTagName("数値4").Item(0)?.InnerText & ""
             If Gyomu_Item(4).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(4), "^[0-9]+$") = False Then
                     MyCode = "CX932"
@@ -1515,7 +1514,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(5) = Root.GetElementsByTagName("数値5").Item(0).InnerText
+            Gyomu_Item(5) = Root?.GetElementsByTagName("数値5").Item(0)?.InnerText & ""
             If Gyomu_Item(5).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(5), "^[0-9]+$") = False Then
                     MyCode = "CX942"
@@ -1528,7 +1527,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(6) = Root.GetElementsByTagName("数値6").Item(0).InnerText
+            Gyomu_Item(6) = Root?.GetElementsByTagName("数値6").Item(0)?.InnerText & ""
             If Gyomu_Item(6).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(6), "^[0-9]+$") = False Then
                     MyCode = "CX952"
@@ -1541,7 +1540,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(7) = Root.GetElementsByTagName("数値7").Item(0).InnerText
+            Gyomu_Item(7) = Root?.GetElementsByTagName("数値7").Item(0)?.InnerText & ""
             If Gyomu_Item(7).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(7), "^[0-9]+$") = False Then
                     MyCode = "CX962"
@@ -1554,7 +1553,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(8) = Root.GetElementsByTagName("数値8").Item(0).InnerText
+            Gyomu_Item(8) = Root?.GetElementsByTagName("数値8").Item(0)?.InnerText & ""
             If Gyomu_Item(8).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(8), "^[0-9]+$") = False Then
                     MyCode = "CX972"
@@ -1567,7 +1566,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(9) = Root.GetElementsByTagName("数値9").Item(0).InnerText
+            Gyomu_Item(9) = Root?.GetElementsByTagName("数値9").Item(0)?.InnerText & ""
             If Gyomu_Item(9).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(9), "^[0-9]+$") = False Then
                     MyCode = "CX982"
@@ -1580,7 +1579,7 @@ Public Class FrmDataCheck
                 End If
             End If
 
-            Gyomu_Item(10) = Root.GetElementsByTagName("数値10").Item(0).InnerText
+            Gyomu_Item(10) = Root?.GetElementsByTagName("数値10").Item(0)?.InnerText & ""
             If Gyomu_Item(10).Length > 0 Then
                 If System.Text.RegularExpressions.Regex.IsMatch(Gyomu_Item(10), "^[0-9]+$") = False Then
                     MyCode = "CX992"
@@ -1595,7 +1594,7 @@ Public Class FrmDataCheck
 
             'v2020-04追加：文字列1～10は半角と全角制限を掛けるが任意項目
             '20201111追加:全半角制限外し
-            Gyomu_Strings(1) = Root.GetElementsByTagName("文字列A").Item(0).InnerText
+            Gyomu_Strings(1) = Root?.GetElementsByTagName("文字列A").Item(0)?.InnerText & ""
             ' These optional string items follow the D-mode rules, with CX codes.
             If CheckKinsoku(Gyomu_Strings(1)) = False Then
                 MyCode = "CXA02"
@@ -1607,7 +1606,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(2) = Root.GetElementsByTagName("文字列B").Item(0).InnerText
+            Gyomu_Strings(2) = Root?.GetElementsByTagName("文字列B").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(2)) = False Then
                 MyCode = "CXA12"
                 MyMsg = "文字列Ｂに禁止文字が含まれています。"
@@ -1618,7 +1617,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(3) = Root.GetElementsByTagName("文字列C").Item(0).InnerText
+            Gyomu_Strings(3) = Root?.GetElementsByTagName("文字列C").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(3)) = False Then
                 MyCode = "CXA22"
                 MyMsg = "文字列Ｃに禁止文字が含まれています。"
@@ -1629,7 +1628,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(4) = Root.GetElementsByTagName("文字列D").Item(0).InnerText
+            Gyomu_Strings(4) = Root?.GetElementsByTagName("文字列D").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(4)) = False Then
                 MyCode = "CXA32"
                 MyMsg = "文字列Ｄに禁止文字が含まれています。"
@@ -1640,7 +1639,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(5) = Root.GetElementsByTagName("文字列E").Item(0).InnerText
+            Gyomu_Strings(5) = Root?.GetElementsByTagName("文字列E").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(5)) = False Then
                 MyCode = "CXA42"
                 MyMsg = "文字列Ｅに禁止文字が含まれています。"
@@ -1651,7 +1650,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(6) = Root.GetElementsByTagName("文字列F").Item(0).InnerText
+            Gyomu_Strings(6) = Root?.GetElementsByTagName("文字列F").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(6)) = False Then
                 MyCode = "CXA52"
                 MyMsg = "文字列Ｆに禁止文字が含まれています。"
@@ -1662,7 +1661,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(7) = Root.GetElementsByTagName("文字列G").Item(0).InnerText
+            Gyomu_Strings(7) = Root?.GetElementsByTagName("文字列G").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(7)) = False Then
                 MyCode = "CXA62"
                 MyMsg = "文字列Ｇに禁止文字が含まれています。"
@@ -1673,7 +1672,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(8) = Root.GetElementsByTagName("文字列H").Item(0).InnerText
+            Gyomu_Strings(8) = Root?.GetElementsByTagName("文字列H").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(8)) = False Then
                 MyCode = "CXA72"
                 MyMsg = "文字列Ｈに禁止文字が含まれています。"
@@ -1684,7 +1683,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(9) = Root.GetElementsByTagName("文字列I").Item(0).InnerText
+            Gyomu_Strings(9) = Root?.GetElementsByTagName("文字列I").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(9)) = False Then
                 MyCode = "CXA82"
                 MyMsg = "文字列Ｉに禁止文字が含まれています。"
@@ -1695,7 +1694,7 @@ Public Class FrmDataCheck
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
-            Gyomu_Strings(10) = Root.GetElementsByTagName("文字列J").Item(0).InnerText
+            Gyomu_Strings(10) = Root?.GetElementsByTagName("文字列J").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Strings(10)) = False Then
                 MyCode = "CXA92"
                 MyMsg = "文字列Ｊに禁止文字が含まれています。"
@@ -1708,7 +1707,7 @@ Public Class FrmDataCheck
 
 
             '予備
-            Gyomu_Yobi = Root.GetElementsByTagName("予備").Item(0).InnerText
+            Gyomu_Yobi = Root?.GetElementsByTagName("予備").Item(0)?.InnerText & ""
             If CheckKinsoku(Gyomu_Yobi) = False Then
                 MyCode = "CXB02"
                 MyMsg = "予備に禁止文字が含まれています。"

@@ -198,6 +198,8 @@ Public Class FrmDiscDivide
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_STB)) >= 0
                         If VersionStr = "K2020-04" Then
                             SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_STB) & "\" & SourcePath
+                        Else
+                            SourcePath = ""
                         End If
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_OTHRS)) >= 0
@@ -305,6 +307,7 @@ Public Class FrmDiscDivide
             Catch ex As Exception
                 MessageBox.Show("指定したフォルダには出力できません。" & vbCrLf & "ファイルの書き込みができることを確認してください", "分割出力フォルダ指定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Cursor.Current = Cursors.Default
+                Exit Sub
             Finally
                 writer.Close()
                 ' Resetting to 1 keeps the in-memory index as a single-disc document for later

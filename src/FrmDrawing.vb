@@ -364,10 +364,10 @@ Public Class FrmDrawing
                 .Item(4, NewRowIndex).Value = Format(dTable_Drawing.Rows.Count, "000")
             Else
                 Dim Str1 As String
-                ' From 1000 on, a letter replaces the thousands digit and the prefix stays three
-                ' characters long. Example: count 1234 gives Fix(1.234)+64 = 65 = "A", and
-                ' "1234".Substring(2, 2) = "34", so the prefix is A34.
-                Str1 = Chr(Fix(dTable_Drawing.Rows.Count / 1000) + 64) 'A to Z
+                ' From 1000 on, a letter replaces the first two digits and the prefix stays three
+                ' characters long, as for photos. Example: count 1234 gives Fix(12.34)+55 = 67 =
+                ' "C", and "1234".Substring(2, 2) = "34", so the prefix is C34.
+                Str1 = Chr(Fix(dTable_Drawing.Rows.Count / 100) + 55) 'A to Z
                 .Item(3, NewRowIndex).Value = Str1 &
                                               Format(dTable_Drawing.Rows.Count, "0000").Substring(2, 2) &
                                               IO.Path.GetFileName(MyFullPath)
@@ -455,6 +455,9 @@ Public Class FrmDrawing
 
         '進捗ダイアログを表示
         MyDialog.Show()
+
+        '前回のチェック結果を消す
+        dTable_Drawing_Err.Clear()
 
         ' With no folder both passes are skipped, but the dialog is still closed and the form
         ' re-enabled.
@@ -795,13 +798,13 @@ Public Class FrmDrawing
     End Sub
 
     ''' <summary>
-    ''' When the source allows Move, the effect becomes Move; otherwise the effect set in DragEnter
-    ''' is kept.
+    ''' The drop copies the files, so a drop accepted in DragEnter stays a Copy and a refused one
+    ''' stays refused.
     ''' </summary>
     Private Sub DataGridView1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragOver
-        'Moveのみ許可している時の処理
-        If (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
-            e.Effect = DragDropEffects.Move
+        'Copyを許可している時の処理
+        If e.Effect <> DragDropEffects.None AndAlso (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
+            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
@@ -1099,7 +1102,10 @@ Public Class FrmDrawing
                         FileNameNew = Format(intI + 1, "000") & .Item(3, intI).Value.ToString.Substring(3)
                         .Item(3, intI).Value = FileNameNew
                         .Item(4, intI).Value = Format(intI + 1, "000")
-                        RenameDrawingFile(FileNameOld, FileNameNew)
+                        If RenameDrawingFile(FileNameOld, FileNameNew) = False Then
+                            .Item(3, intI).Value = FileNameOld
+                            .Item(4, intI).Value = FileNameOld.Substring(0, 3)
+                        End If
                     End If
                 Next
             End If
@@ -1267,13 +1273,19 @@ Public Class FrmDrawing
                 dtable.Rows(.CurrentRow.Index).Item(1) = FileNameNew
 
                 dtable.Rows(.CurrentRow.Index).Item(2) = CodeStr
-                RenameDrawingFile(FileNameOld, FileNameNew)
+                If RenameDrawingFile(FileNameOld, FileNameNew) = False Then
+                    dtable.Rows(.CurrentRow.Index).Item(1) = FileNameOld
+                    dtable.Rows(.CurrentRow.Index).Item(2) = FileNameOld.Substring(0, 3)
+                End If
 
                 FileNameOld = dtable.Rows(.CurrentRow.Index - 1).Item("DrawingFileName").ToString
                 FileNameNew = CodeStr_Up & dtable.Rows(.CurrentRow.Index - 1).Item("DrawingFileName").ToString.Substring(3)
                 dtable.Rows(.CurrentRow.Index - 1).Item(1) = FileNameNew
                 dtable.Rows(.CurrentRow.Index - 1).Item(2) = CodeStr_Up
-                RenameDrawingFile(FileNameOld, FileNameNew)
+                If RenameDrawingFile(FileNameOld, FileNameNew) = False Then
+                    dtable.Rows(.CurrentRow.Index - 1).Item(1) = FileNameOld
+                    dtable.Rows(.CurrentRow.Index - 1).Item(2) = FileNameOld.Substring(0, 3)
+                End If
 
                 ' The selection follows the moved row.
                 .CurrentCell = .Item(.CurrentCell.ColumnIndex, .CurrentCell.RowIndex - 1)
@@ -1324,13 +1336,19 @@ Public Class FrmDrawing
                 FileNameNew = CodeStr & dtable.Rows(.CurrentRow.Index).Item("DrawingFileName").ToString.Substring(3)
                 dtable.Rows(.CurrentRow.Index).Item(1) = FileNameNew
                 dtable.Rows(.CurrentRow.Index).Item(2) = CodeStr
-                RenameDrawingFile(FileNameOld, FileNameNew)
+                If RenameDrawingFile(FileNameOld, FileNameNew) = False Then
+                    dtable.Rows(.CurrentRow.Index).Item(1) = FileNameOld
+                    dtable.Rows(.CurrentRow.Index).Item(2) = FileNameOld.Substring(0, 3)
+                End If
 
                 FileNameOld = dtable.Rows(.CurrentRow.Index + 1).Item("DrawingFileName").ToString
                 FileNameNew = CodeStr_Down & dtable.Rows(.CurrentRow.Index + 1).Item("DrawingFileName").ToString.Substring(3)
                 dtable.Rows(.CurrentRow.Index + 1).Item(1) = FileNameNew
                 dtable.Rows(.CurrentRow.Index + 1).Item(2) = CodeStr_Down
-                RenameDrawingFile(FileNameOld, FileNameNew)
+                If RenameDrawingFile(FileNameOld, FileNameNew) = False Then
+                    dtable.Rows(.CurrentRow.Index + 1).Item(1) = FileNameOld
+                    dtable.Rows(.CurrentRow.Index + 1).Item(2) = FileNameOld.Substring(0, 3)
+                End If
 
                 .CurrentCell = .Item(.CurrentCell.ColumnIndex, .CurrentCell.RowIndex + 1)
             Else
@@ -1343,9 +1361,11 @@ Public Class FrmDrawing
 
     ''' <summary>
     ''' Takes bare file names and resolves them in the drawing folder. A missing source is skipped,
-    ''' and any error is shown instead of raised.
+    ''' and any error is shown instead of raised; False then tells the caller that the file kept
+    ''' its old name.
     ''' </summary>
-    Private Sub RenameDrawingFile(ByVal Str1 As String, ByVal Str2 As String)
+    Private Function RenameDrawingFile(ByVal Str1 As String, ByVal Str2 As String) As Boolean
+        RenameDrawingFile = True
         Try
             Str1 = GetFolderPath(SubFolder.DRAWING) & "\" & Str1
             Str2 = GetFolderPath(SubFolder.DRAWING) & "\" & Str2
@@ -1355,8 +1375,9 @@ Public Class FrmDrawing
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            RenameDrawingFile = False
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Only the table row moves; file names, numbers and files on disk keep their old prefixes.

@@ -351,7 +351,7 @@ Public Class FrmPhotoPIC
                     ' A Daibunrui not found in Daibunrui_Str is replaced with "工事".
                     ' MakeXML_D_Photo_Save applies the same rule when writing.
                     For k = 0 To Daibunrui_Str.Length - 1
-                        If MyNodeList2.Item(0).InnerText = Daibunrui_Str(k) Then
+                        If dRow("Daibunrui") = Daibunrui_Str(k) Then
                             flag = True
                             Exit For
                         End If
@@ -362,7 +362,7 @@ Public Class FrmPhotoPIC
                     End If
 
                     If MODE_Index_C = True Then    'CALS用（必須項目）
-                        If MyNodeList2.Item(0).InnerText = "" Then
+                        If dRow("Daibunrui") = "" Then
                             dRow("Daibunrui") = "工事"
                         End If
                     End If
@@ -1202,8 +1202,9 @@ Public Class FrmPhotoPIC
 
     Private Sub DataGridView1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragOver
 
-        If (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
-            e.Effect = DragDropEffects.Move
+        ' The drop copies the photos, so a drop accepted in DragEnter stays a Copy.
+        If e.Effect <> DragDropEffects.None AndAlso (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
+            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
@@ -1428,10 +1429,10 @@ Public Class FrmPhotoPIC
     End Function
 
     Private Sub ReNumbering()
+        Dim dlgR = New WaitDialog
 
         Try
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-            Dim dlgR = New WaitDialog
             Dim Counter As Integer = dTable_Photo.Rows.Count
             dlgR.Owner = Me
             dlgR.MainMsg = "処理中"
@@ -1456,12 +1457,12 @@ Public Class FrmPhotoPIC
                 MyFName = dTable_Photo.Rows(i).Item("FileNameE").ToString
 
 
-                ' Every FileNameE is taken to start with a three-character prefix. Substring(3)
-                ' drops it and the new prefix goes in front. A name shorter than three characters
-                ' raises an exception here, which ends the loop in the Catch below.
+                ' Every FileNameE is taken to start with a three-character prefix. Mid(, 4) drops
+                ' it and the new prefix goes in front; a shorter or empty name leaves the prefix
+                ' alone.
                 If i + 1 < 1000 Then
                     TestStr1 = MyFName
-                    TestStr = Format(((i + 1)), "000") & MyFName.Substring(3)
+                    TestStr = Format(((i + 1)), "000") & Mid(MyFName, 4)
                 Else
                     ' Same encoding as SetFile. Row 1000 becomes "A00". Row 2150 becomes Chr(21 +
                     ' 55) = "L" and "50", giving "L50".
@@ -1469,7 +1470,7 @@ Public Class FrmPhotoPIC
                     TestStr = Chr(TestInt) & Format(((i + 1)), "0000").Substring(2, 2)
                     TestStr1 = MyFName
 
-                    TestStr = TestStr & MyFName.Substring(3)
+                    TestStr = TestStr & Mid(MyFName, 4)
 
                 End If
 
@@ -1511,6 +1512,8 @@ Public Class FrmPhotoPIC
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
             MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            dlgR.Close()
+            Me.Enabled = True
         End Try
     End Sub
 
@@ -1883,8 +1886,9 @@ Public Class FrmPhotoPIC
 
     Private Sub DataGridView2_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGridView2.DragOver
 
-        If (e.AllowedEffect And DragDropEffects.Move) = DragDropEffects.Move Then
-            e.Effect = DragDropEffects.Move
+        ' The drop copies the photos, so a drop accepted in DragEnter stays a Copy.
+        If e.Effect <> DragDropEffects.None AndAlso (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
+            e.Effect = DragDropEffects.Copy
         End If
 
     End Sub

@@ -123,8 +123,8 @@ Module M_Excel
 
             'Excel起動
             oExcel = GetExcel()
-            ' Hidden while pictures are placed; it is shown again only after the loop finishes
-            ' without error.
+            ' Hidden while pictures are placed; it is shown again after the loop, and on any error
+            ' when it is let go.
             oExcel.Visible = False
 
             Try
@@ -205,6 +205,7 @@ Module M_Excel
                                                 ' 100% of the original picture so Width and Height
                                                 ' hold the picture's own proportions before
                                                 ' resizing.
+                                                If shpsA IsNot Nothing Then ReleaseComObject(shpsA)
                                                 shpsA = objShapesA.AddPicture(wkFilePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, 20, 20, 0, 0)
 
                                                 shpsA.ScaleHeight(1, Microsoft.Office.Core.MsoTriState.msoTrue)
@@ -307,6 +308,7 @@ Module M_Excel
                                             ' the picture's column. A 4:3 picture ends up about
                                             ' 133 points wide.
                                             If OutputFlg = "Index" Then
+                                                If shpsO IsNot Nothing Then ReleaseComObject(shpsO)
                                                 shpsO = objShapesO.AddPicture(wkFilePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, 20, 20, 0, 0)
                                                 shpsO.ScaleHeight(1, Microsoft.Office.Core.MsoTriState.msoTrue)
                                                 shpsO.ScaleWidth(1, Microsoft.Office.Core.MsoTriState.msoTrue)
@@ -427,6 +429,8 @@ Module M_Excel
 
             Finally
                 If Not oExcel Is Nothing Then
+                    oExcel.DisplayAlerts = True
+                    oExcel.Visible = True
                     ReleaseComObject(oExcel)
                 End If
             End Try

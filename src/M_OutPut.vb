@@ -17,12 +17,12 @@ Module M_OutPut
                 Return "1 KB"
             Case 1025 To 1048576  '1025～1048576
                 Return Math.Round(FileSizeNumber / 1024, 0) & " KB"
-            Case 1048577 To 1099511627776  '1048577～1099511627776
+            Case 1048577 To 1073741824  '1048577～1073741824
                 Return Math.Round(FileSizeNumber / 1048576, 2) & " MB"
+            Case 1073741825 To 1099511627776  '1073741825～1099511627776
+                Return Math.Round(FileSizeNumber / 1073741824, 2) & " GB"
             Case 1099511627777 To 1.2089258196146292E+24  '1099511627777～1.2089258196146292E+24
-                Return Math.Round(FileSizeNumber / 1099511627776, 2) & " GB"
-            Case 1.2089258196146292E+24 To 1.461501637330903E+48  '1.2089258196146292E+24～1.461501637330903E+48
-                Return Math.Round(FileSizeNumber / 1.2089258196146292E+24, 2) & " TB"
+                Return Math.Round(FileSizeNumber / 1099511627776, 2) & " TB"
             Case Else
                 Return FileSizeNumber.ToString
         End Select

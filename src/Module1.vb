@@ -751,13 +751,13 @@ Module Module1
     ''' the running count, and renaming the file on disk to match.
     ''' </summary>
     Public Sub RenameFileName_Photo(ByVal MyParentFrm As Form, ByRef sortTargetTable As DataTable)
+        Dim myWaitDialogForm As New WaitDialog
         Try
             Dim MyDBayashi As String
             Dim MyCnt As Integer = 0
             Dim BeforeFName As String = ""
             Dim AfterFName As String = ""
 
-            Dim myWaitDialogForm As New WaitDialog
             Dim total As Integer
 
             total = dTable_Photo.Rows.Count
@@ -828,6 +828,10 @@ Module Module1
             myWaitDialogForm.Close()
             MyParentFrm.Enabled = True
         Catch ex As Exception
+            ErrorLog.WriteErrorLog(ex.ToString, Nothing)
+            MessageBox.Show(ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            myWaitDialogForm.Close()
+            MyParentFrm.Enabled = True
         End Try
     End Sub
     ''' <summary>

@@ -48,6 +48,7 @@ Public Class DataCheckTests
     Public Sub FaultsAreReportedAndPutOnTheSheet()
         OutputTests.OpenIndex("業務管理")
         xmlDoc.DocumentElement("住所").InnerText = ""
+        xmlDoc.DocumentElement.RemoveChild(xmlDoc.DocumentElement("数値1"))
         Directory.CreateDirectory(M_Path.GetFolderPath(SubFolder.REPORT))
         File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/report.pdf", "")
         File.WriteAllText(M_Path.GetFolderPath(SubFolder.REPORT) & "/memo.docx", "")

@@ -23,6 +23,8 @@ Friend Class Dialogs
     End Sub
 
     Private Sub Answer() Handles _timer.Tick
+        ' A dialog that has closed is answered again when it opens again.
+        _answered.RemoveWhere(Function(f) Not f.Visible)
         For Each frm As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
             If frm.Visible AndAlso frm.Modal AndAlso frm.GetType().Assembly Is GetType(Form).Assembly AndAlso _answered.Add(frm) Then
                 Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

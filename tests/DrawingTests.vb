@@ -64,9 +64,38 @@ Public Class DrawingTests
                                       Next
                                       err.Close()
                                   End Sub
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            For Each activation In {1, 2}
+                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            Next
         End Using
-        Assert.Equal({":stray.pdf", "002:"}, errors)
+        Assert.Equal({":stray.pdf", "002:", ":stray.pdf", "002:"}, errors)
+    End Sub
+
+    <Fact>
+    Public Sub PastRow999TheFirstTwoDigitsBecomeALetter()
+        Dim folder As String = Nothing
+        Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
+            Dim table As DataTable = dSet_Drawing.Tables("t_Drawing")
+            For i = 1 To 1233
+                table.Rows.Add("x", "xxx" & i & ".pdf", "xxx", "")
+            Next
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a.pdf"))
+            Assert.Equal({"C34a.pdf", "C34"}, {table.Rows(1233)("DrawingFileName"), table.Rows(1233)("DrawingNumber")})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARenameThatFailsKeepsTheRowOnItsFile()
+        Dim folder As String = Nothing
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using dialogs As New Dialogs(DialogResult.Yes), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a.pdf", tag & ".pdf", "c.pdf"))
+            File.WriteAllText(folder & "/図面/002c.pdf", "")
+            FolderTests.ClickCell(frm.DataGridView1, 1, 1)
+            Assert.Equal({"001a.pdf", "003c.pdf"}, Listed(frm.DataGridView1, 3))
+            Assert.Equal({"001", "003"}, Listed(frm.DataGridView1, 4))
+            Assert.True(File.Exists(folder & "/図面/003c.pdf"))
+        End Using
     End Sub
 
     <Fact>

@@ -138,6 +138,51 @@ Public Class FolderTests
         End Using
     End Sub
 
+    ''' <summary>The effect a drag gets over a grid once it has entered it and moved on it, from a source that also allows Move.</summary>
+    Private Shared Function DragEffect(ByVal grid As DataGridView, ByVal data As DataObject) As DragDropEffects
+        Dim args As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.None)
+        For Each handler In {"OnDragEnter", "OnDragOver"}
+            GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {args})
+        Next
+        Return args.Effect
+    End Function
+
+    <Fact>
+    Public Sub DragsOfFilesAreCopiesAndOtherDragsAreRefused()
+        Dim folder As String = OpenDirect("業務管理")
+        Dim file As String = Sources("a.pdf")(0)
+        Directory.CreateDirectory(folder & "/図面")
+        Using dialogs As New Dialogs(), report As New FrmReport(), other As New FrmOTHRS(), drawing As New FrmDrawing()
+            Dim photos As FrmPhotoPIC = PhotoTests.OpenPhotos(folder)
+            For Each grid In {report.DataGridView1, other.DataGridView1, drawing.DataGridView1, photos.DataGridView1, photos.DataGridView2}
+                Assert.Equal(DragDropEffects.Copy, DragEffect(grid, New DataObject(DataFormats.FileDrop, {file})))
+                Assert.Equal(DragDropEffects.None, DragEffect(grid, New DataObject(DataFormats.FileDrop, {file, Path.GetDirectoryName(file)})))
+                Assert.Equal(DragDropEffects.None, DragEffect(grid, New DataObject(DataFormats.Text, "a.pdf")))
+            Next
+            photos.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFolderThatFailsToCopyIsReportedAndNotListed()
+        Dim others As String = OpenDirect("工事管理") & "/その他"
+        Dim source As String = Path.GetDirectoryName(Sources("図.txt")(0))
+        Directory.CreateDirectory(others)
+        Diagnostics.Process.Start("chattr", "+i " & others).WaitForExit()
+        Using dialogs As New Dialogs(), frm As New FrmOTHRS()
+            frm.Show()
+            Drop(frm.DataGridView1, source)
+            Diagnostics.Process.Start("chattr", "-i " & others).WaitForExit()
+            Assert.Empty(Names(frm.DataGridView1))
+            Assert.Equal({"フォルダの登録に失敗しました。"}, dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SizesAreShownInTheirOwnUnit()
+        Assert.Equal({"1 KB", "2 KB", "1.5 MB", "2 GB", "3 TB"}, {ChangeFileSize(0), ChangeFileSize(1536), ChangeFileSize(1572864), ChangeFileSize(2147483648L), ChangeFileSize(3298534883328L)})
+    End Sub
+
     <Fact>
     Public Sub PhotoNamesAreComparedWithoutTheirPrefixAndMustBeJpeg()
         Dim folder As String = OpenDirect("業務管理")

@@ -78,7 +78,7 @@ Public Class OutputTests
     End Sub
 
     ''' <summary>Four photos selected and shown in the album view, whose output button is pressed.</summary>
-    Private Shared Function AlbumOutput(ByVal button As Func(Of FrmPicAlbum, Button)) As String
+    Private Shared Function AlbumOutput(ByVal button As Func(Of FrmPicAlbum, Button), Optional ByVal broken As String = "") As String
         OpenIndex("業務管理")
         Dim text As String = Nothing
         Using dialogs As New Dialogs(DialogResult.Yes)
@@ -86,6 +86,7 @@ Public Class OutputTests
             FolderTests.Drop(frm.DataGridView1, PhotoTests.Photos("a.jpg", "b.jpg", "c.jpg", "d.jpg"))
             frm.cmdSelectAll.PerformClick()
             dialogs.OnAppDialog = Sub(album)
+                                      If broken <> "" Then File.WriteAllText(M_Path.GetFolderPath(SubFolder.PHOTO_PIC) & "\" & broken, "")
                                       text = Printed(Sub() button(CType(album, FrmPicAlbum)).PerformClick())
                                       album.Close()
                                   End Sub
@@ -109,6 +110,13 @@ Public Class OutputTests
         Assert.Contains("at (20, 27) size 240 x 180", text)
         Assert.Contains("PageBreak before row 48", text)
         Assert.DoesNotContain("Sheet: インデックス", text)
+    End Sub
+
+    <Fact>
+    Public Sub APictureThatFailsToInsertLeavesExcelShown()
+        Dim text As String = AlbumOutput(Function(album) album.cmdPrint, broken:="002b.jpg")
+        Assert.Contains("D15: 市道改良設計", text)
+        Assert.Contains("C3: a.jpg", text)
     End Sub
 
     <Fact>
