@@ -157,10 +157,9 @@ Public Class FrmPhotoPIC
         ' TreeView からテーブルの内容にフィルタを行う
         Dim MyStr As String = FilterStr
         ' Quotes are doubled so a file name containing ' still forms a valid filter literal.
+        ' ’ is no quote in filter syntax and stays as it is.
         If MyStr.IndexOf("'") >= 0 Then
             MyStr = MyStr.Replace("'", "''")
-        ElseIf MyStr.IndexOf("’") > 0 Then
-            MyStr = MyStr.Replace("’", "''")
         End If
 
         ' Shows only the drawings whose ParentFileName equals the photo's FileNameE.
@@ -1766,8 +1765,6 @@ Public Class FrmPhotoPIC
             ' becomes a''b.
             If MyArray(i).IndexOf("'") >= 0 Then
                 MyArray(i) = MyArray(i).Replace("'", "''")
-            ElseIf MyArray(i).IndexOf("’") > 0 Then
-                MyArray(i) = MyArray(i).Replace("’", "''")
             End If
         Next
 
@@ -2275,8 +2272,6 @@ Public Class FrmPhotoPIC
                 ' drawings whose ParentFileName equals this FileNameE.
                 If MyStr1.IndexOf("'") >= 0 Then
                     MyStr1 = MyStr1.Replace("'", "''")
-                ElseIf MyStr1.IndexOf("’") > 0 Then
-                    MyStr1 = MyStr1.Replace("’", "''")
                 End If
 
                 Dim FilterStr As String = "ParentFileName = '" & MyStr1 & "'"
@@ -2524,9 +2519,9 @@ Public Class FrmPhotoPIC
             If e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Back Then
                 ' フォントロック、フォントの修正はできるようにする
                 ' 写真情報ファイル名のところ、写真ファイル名のところ
-                If dgv.CurrentCell.ReadOnly Then Continue For
+                If dgv.Item(col, row).ReadOnly Then Continue For
                 ' Delete and Backspace leave the two check box columns, 0 and 代表写真, unchanged.
-                ' They also change nothing while the current cell is read-only.
+                ' They also leave read-only cells, such as the file name, unchanged.
                 If col = 0 Or col = Col_Daihyo Then
                     Continue For
                 End If
@@ -2578,7 +2573,7 @@ Public Class FrmPhotoPIC
                                 If col + Yoko <> 0 _
                                   And col + Yoko <> 3 _
                                   And col + Yoko <> 5 _
-                                  And col + Yoko <> 13 Then
+                                  And col + Yoko <> Col_Daihyo Then
                                     dgv.Item(col + Yoko, row + line).Value = aaa
                                 End If
 
@@ -2587,6 +2582,8 @@ Public Class FrmPhotoPIC
                         End If
                     Next
                 Next
+                ' 貼り付けは一度だけ
+                Exit For
             End If
         Next
 

@@ -166,6 +166,7 @@ Public Class FrmPhotoPicErr
         ' The dialog opens only when at least one row is checked.
         Dim FormErr As New FrmPhotoPicErrDlg
         FormErr.ShowDialog()
+        FormErr.Dispose()
 
     End Sub
 
@@ -189,6 +190,7 @@ Public Class FrmPhotoPicErr
         Dim CurrentRow As Integer
 
         Dim drCurrent As DataRow
+        Dim drErr As DataRow
 
         FileNameNew = ""
         FileNameBase = ""
@@ -200,11 +202,14 @@ Public Class FrmPhotoPicErr
             End If
 
             CurrentRow = DataGridView1.CurrentCell.RowIndex
+            ' The grid row's own record, which a sort or a removed row would put at another index
+            ' of the table.
+            drErr = CType(DataGridView1.Rows(CurrentRow).DataBoundItem, DataRowView).Row
 
             ' Browse acts only on rows with no file name. Rows whose serial is also empty have no
             ' record data, so they are left for deletion instead.
-            If MyTableErr.Rows(CurrentRow)("FileNameJ") = "" Then           '何も登録されていないものに対して
-                If MyTableErr.Rows(CurrentRow)("Serial") = "" Then          'シリアル不整で何も登録されていないもの
+            If drErr("FileNameJ") = "" Then           '何も登録されていないものに対して
+                If drErr("Serial") = "" Then          'シリアル不整で何も登録されていないもの
                     Exit Sub                                                'とりあえずなにもしない
                 Else
 
@@ -228,7 +233,7 @@ Public Class FrmPhotoPicErr
                             ' The stored name is the serial followed by the chosen file's name.
                             ' For example, serial "0012" and "a.jpg" give "0012a.jpg".
                             FileNameNew = GetDelPhotoFolderPath(SubFolder.PHOTO_PIC) & "\" & _
-                                MyTableErr.Rows(CurrentRow)("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)        '先頭にシリアルを付与して登録
+                                drErr("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)        '先頭にシリアルを付与して登録
 
                             If FileNameBase = FileNameNew Then
                                 '同じファイルだったら、なにもしない
@@ -245,7 +250,7 @@ Public Class FrmPhotoPicErr
 
                         Case "Drawing"
                             FileNameNew = GetFolderPath(SubFolder.DRAWING) & "\" &
-                                MyTableErr.Rows(CurrentRow)("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)        '先頭にシリアルを付与して登録
+                                drErr("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)        '先頭にシリアルを付与して登録
 
                             If FileNameBase = FileNameNew Then
                                 '同じファイルだったら、なにもしない
@@ -279,23 +284,23 @@ Public Class FrmPhotoPicErr
 
                     ' The dsRow column holds the row index in MyTable_Ori, so the chosen file is
                     ' written back to the original record rather than to the error list.
-                    drCurrent = MyTable_Ori.Rows(Integer.Parse(MyTableErr.Rows(CurrentRow)("dsRow")))
+                    drCurrent = MyTable_Ori.Rows(Integer.Parse(drErr("dsRow")))
                     If drCurrent IsNot Nothing Then
                         Select Case DelFlag_Str
                             Case "Photo"
                                 drCurrent("FileNameJ") = System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                                 ' FileNameJ keeps the bare name and FileNameE the serial-prefixed
                                 ' name, which matches the copied file.
-                                drCurrent("FileNameE") = MyTableErr.Rows(CurrentRow)("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
+                                drCurrent("FileNameE") = drErr("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                             Case "Drawing"
                                 drCurrent("DrawingName") = System.IO.Path.GetFileName(OpenFileDialog1.FileName)
-                                drCurrent("DrawingFileName") = MyTableErr.Rows(CurrentRow)("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
+                                drCurrent("DrawingFileName") = drErr("Serial") & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                         End Select
                     End If
 
                     ' Removing the fixed row shrinks the bound grid. Closing is allowed only once
                     ' every row is gone.
-                    MyTableErr.Rows(CurrentRow).Delete()
+                    drErr.Delete()
 
                     MessageBox.Show("選択したファイルを登録しました。", "参照", MessageBoxButtons.OK, MessageBoxIcon.Information)
 

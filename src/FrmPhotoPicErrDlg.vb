@@ -74,6 +74,10 @@ Public Class FrmPhotoPicErrDlg
 
         'Table_Oriの削除
         For i As Integer = FrmPhotoPicErr.MyTableErr.Rows.Count - 1 To 0 Step -1
+            ' 中断されたら記録は削除しない
+            If waitDlg.IsAborting Then
+                Exit For
+            End If
             If FrmPhotoPicErr.MyTableErr.Rows(i)("Sel") = True Then
                 ' Rows without a file name only remove their record in MyTable_Ori, by the index
                 ' held in dsRow.
@@ -86,12 +90,6 @@ Public Class FrmPhotoPicErrDlg
                 End If
 
                 FrmPhotoPicErr.MyTableErr.Rows(i).Delete()
-
-                ' The rows after the removed one move up by one, so their dsRow is lowered to
-                ' match.
-                For x As Integer = i To FrmPhotoPicErr.MyTableErr.Rows.Count - 1
-                    FrmPhotoPicErr.MyTableErr.Rows(x)("dsRow") = Integer.Parse(CStr(FrmPhotoPicErr.MyTableErr.Rows(x)("dsRow"))) - 1
-                Next
             End If
         Next
 
@@ -103,6 +101,13 @@ Public Class FrmPhotoPicErrDlg
 
             For i As Integer = 0 To myRows.Length - 1
                 FrmPhotoPicErr.MyTable_Ori.Rows(myRows(i)).Delete()
+                ' The records after the removed one move up by one, so the dsRow of the error
+                ' rows left that point past it is lowered to match.
+                For Each x As DataRow In FrmPhotoPicErr.MyTableErr.Rows
+                    If x("dsRow") > myRows(i) Then
+                        x("dsRow") = x("dsRow") - 1
+                    End If
+                Next
             Next
         End If
 
@@ -121,13 +126,15 @@ Public Class FrmPhotoPicErrDlg
         System.Threading.Thread.Sleep(100)
 
         Call Activate()
+        Dim Aborted As Boolean = waitDlg.IsAborting
 
         '待機ダイアログを閉じる
         waitDlg.Close()
 
         Me.Enabled = True
 
-        If MessageBox.Show("選択したファイルを削除しました(" & Count & "ファイル)。" & vbCrLf & "番号を詰める処理を実施します。", "ファイルの削除", MessageBoxButtons.OK, MessageBoxIcon.Information) = System.Windows.Forms.DialogResult.OK Then
+        ' After an abort the numbers are left as they are.
+        If Not Aborted AndAlso MessageBox.Show("選択したファイルを削除しました(" & Count & "ファイル)。" & vbCrLf & "番号を詰める処理を実施します。", "ファイルの削除", MessageBoxButtons.OK, MessageBoxIcon.Information) = System.Windows.Forms.DialogResult.OK Then
             ReOrderPhoto()
         End If
 
@@ -186,18 +193,18 @@ Public Class FrmPhotoPicErrDlg
 
     ''' <summary>
     ''' Renumbers every row of the table from 1 in row order, renaming the files on disk to match
-    ''' and updating Num, DrawingNumber and parent references. Any exception ends the work with no
-    ''' message.
+    ''' and updating Num, DrawingNumber and parent references. Any exception ends the work with a
+    ''' message, and the form is given back.
     ''' </summary>
     Private Sub RenameFileName(ByVal MyParentFrm As System.Windows.Forms.Form, ByRef sortTargetTable As DataTable, Optional ByVal colName As String = "FileNameE", Optional ByVal type As M_Path.SubFolder = M_Path.SubFolder.PHOTO)
+        '待機ダイアログの設定
+        Dim waitDlg As New WaitDialog
         Try
             Dim LoopCount As Integer = 0
             Dim strLoopCounter As String
             Dim OldFileName As String = ""
             Dim NewFileName As String = ""
 
-            '待機ダイアログの設定
-            Dim waitDlg As New WaitDialog
             Dim ProgrssMax As Integer = sortTargetTable.Rows.Count
             waitDlg.Owner = MyParentFrm
             waitDlg.MainMsg = "処理中"
@@ -257,7 +264,10 @@ Public Class FrmPhotoPicErrDlg
                             System.IO.File.Move(OldPath, NewPath)
                         End If
                     Catch ex As System.IO.IOException
-                        Console.WriteLine(ex.Message)
+                        ' 名前を変えられなかったファイルの行は元の名前のまま
+                        MessageBox.Show(ex.Message)
+                        sortTargetTable.Rows(i)(colName) = OldFileName
+                        NewPath = OldPath
                     End Try
                 End If
 
@@ -301,7 +311,10 @@ Public Class FrmPhotoPicErrDlg
 
             MyParentFrm.Enabled = True
         Catch ex As Exception
-
+            ErrorLog.WriteErrorLog(ex.ToString, Nothing)
+            MessageBox.Show(ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            waitDlg.Close()
+            MyParentFrm.Enabled = True
         End Try
     End Sub
 End Class

@@ -35,7 +35,8 @@ Public Class FrmPhotoPicImport
             Exit Sub
         Else
             ' The file name alone selects the layout. ToUpper makes the match case-insensitive,
-            ' and an unrecognised name leaves both modes false and the path box unchanged.
+            ' and an unrecognised name leaves the modes, the path box and the loaded list as they
+            ' were.
             Select Case IO.Path.GetFileName(OpenFileDialog1.FileName).ToUpper
                 Case "写真管理.XML"
                     MODE_Solnera = True
@@ -44,8 +45,6 @@ Public Class FrmPhotoPicImport
                     MODE_Solnera = False
                     MODE_CALS = True
                 Case Else
-                    MODE_Solnera = False
-                    MODE_CALS = False
                     MessageBox.Show("写真管理.xmlまたはPHOTO.xmlを指定してください。", "ファイルの指定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
             End Select
@@ -90,10 +89,11 @@ Public Class FrmPhotoPicImport
         '写真ファイル名に重複が無いか調べる
         If CheckSanko() = True Then
             If CheckFiles() = True Then
-                Call ImportData()
                 'インポートに成功した場合はダイアログの戻り値をOKにする
-                DialogResult = Windows.Forms.DialogResult.OK
-                Me.Close()
+                If ImportData() Then
+                    DialogResult = Windows.Forms.DialogResult.OK
+                    Me.Close()
+                End If
             End If
         End If
     End Sub
@@ -394,7 +394,8 @@ Public Class FrmPhotoPicImport
         End With
     End Sub
 
-    Private Sub ImportData()
+    Private Function ImportData() As Boolean
+        ImportData = True
         Dim fname As String
         Dim DEST_FOLDER_PIC As String = ""
         Dim DEST_FOLDER_DRA As String = ""
@@ -404,7 +405,7 @@ Public Class FrmPhotoPicImport
         'Read control value
         fname = txtFileName.Text
         'Xmlファイルがあるフォルダと一致
-        If DataGridView1.Rows.Count < 1 Then Exit Sub
+        If DataGridView1.Rows.Count < 1 Then Exit Function
 
         ' Despite the variable names, these folders beside the XML file are where the files are
         ' read from.
@@ -416,6 +417,8 @@ Public Class FrmPhotoPicImport
             DEST_FOLDER_DRA = IO.Path.GetDirectoryName(fname) + "\DRA\"
         End If
 
+        'プログレスアクション
+        Dim dialogProg As WaitDialog = New WaitDialog()
         Try
             Dim i As Integer
             Dim j As Integer
@@ -430,8 +433,6 @@ Public Class FrmPhotoPicImport
             Dim SRCPATH_DRA As String = ""
             Dim DESTPATH_DRA As String = ""
 
-            'プログレスアクション
-            Dim dialogProg As WaitDialog = New WaitDialog()
             Dim maxCount As Integer = dTable_Photo_Imp.Rows.Count
             dialogProg.Owner = Me
             dialogProg.MainMsg = "処理中"
@@ -470,7 +471,7 @@ Public Class FrmPhotoPicImport
                     ' In Solnera mode the source name already starts with a three-character
                     ' serial, which is replaced. In CALS mode the serial is added in front.
                     If MODE_Solnera = True Then
-                        dRowDest("FileNameE") = serial + dRowSrc("FileNameE").ToString.Substring(3)
+                        dRowDest("FileNameE") = serial + Mid(dRowSrc("FileNameE").ToString, 4)
                     ElseIf MODE_CALS = True Then
                         dRowDest("FileNameE") = serial + dRowSrc("FileNameE").ToString
                     End If
@@ -589,10 +590,14 @@ Public Class FrmPhotoPicImport
 
         Catch Ex As Exception
             'エラーが発生したときの処理
-
+            ErrorLog.WriteErrorLog(Ex.ToString, Nothing)
+            MessageBox.Show(Ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            dialogProg.Close()
+            Me.Enabled = True
+            ImportData = False
         End Try
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Returns True only when path resolves strictly inside folder. The trailing separator stops
@@ -650,7 +655,7 @@ Public Class FrmPhotoPicImport
             ' In CALS mode the import name has no serial yet, so it is compared whole.
             If MODE_CALS = False Then
                 If MODE_Solnera = True Then
-                    fName = fName.Substring(3, fName.Length - 3) '先頭に3桁のシリアル番号が存在するので取り除く
+                    fName = Mid(fName, 4) '先頭に3桁のシリアル番号が存在するので取り除く
                 End If
             End If
             If IO.Directory.Exists(GetFolderPath(SubFolder.PHOTO_PIC)) = True Then
@@ -658,7 +663,7 @@ Public Class FrmPhotoPicImport
                 files = IO.Directory.GetFiles(GetFolderPath(SubFolder.PHOTO_PIC))
                 For j = 0 To files.Length - 1
                     fNamePic = IO.Path.GetFileName(files(j))
-                    fNamePic = fNamePic.Substring(3, fNamePic.Length - 3) '先頭に3桁のシリアル番号が存在するので取り除く
+                    fNamePic = Mid(fNamePic, 4) '先頭に3桁のシリアル番号が存在するので取り除く
                     If fNamePic = fName Then
                         flg_Mach = True
                         Exit For
@@ -674,7 +679,7 @@ Public Class FrmPhotoPicImport
                     files = IO.Directory.GetFiles(GetRealFolderPath(SubFolder.PHOTO_PIC))
                     For j = 0 To files.Length - 1
                         fNamePic = IO.Path.GetFileName(files(j))
-                        fNamePic = fNamePic.Substring(3, fNamePic.Length - 3) '先頭に3桁のシリアル番号が存在するので取り除く
+                        fNamePic = Mid(fNamePic, 4) '先頭に3桁のシリアル番号が存在するので取り除く
                         If fNamePic = fName Then
                             flg_Mach = True
                             Exit For

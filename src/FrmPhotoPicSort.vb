@@ -231,6 +231,10 @@ Public Class FrmPhotoPicSort
 
         point = DataGridView1.PointToClient(New Point(e.X, e.Y))
         dragIndex = DataGridView1.HitTest(point.X, point.Y).RowIndex
+        ' 最終行より下へのドロップは最終行へ
+        If dragIndex < 0 Then
+            dragIndex = DataGridView1.Rows.Count - 1
+        End If
 
         'Ctrl + A の処理
         Dim selectedRowCountList(DataGridView1.SelectedRows.Count - 1) As Integer
@@ -385,7 +389,7 @@ Public Class FrmPhotoPicSort
 
             ' -1 means the pointer is over the header or below the last row. Over the header, the
             ' grid scrolls up one row. Below the last row, it scrolls down and targets the
-            ' position after the end.
+            ' last row.
             If [to] = -1 Then
 
                 If CInt(IIf(grid.ColumnHeadersVisible, grid.ColumnHeadersHeight, 0)) + 1 > point.Y Then
@@ -397,8 +401,11 @@ Public Class FrmPhotoPicSort
 
                 Else
 
-                    DataGridView1.FirstDisplayedScrollingRowIndex = DataGridView1.FirstDisplayedScrollingRowIndex + 1
-                    [to] = grid.Rows.Count
+                    If DataGridView1.FirstDisplayedScrollingRowIndex < grid.Rows.Count - 1 Then
+                        DataGridView1.FirstDisplayedScrollingRowIndex = DataGridView1.FirstDisplayedScrollingRowIndex + 1
+                    End If
+                    ' The last row, with the line at its bottom edge.
+                    [to] = grid.Rows.Count - 1
                     next_row = [to] > [from]
 
                     Return [from] <> [to]

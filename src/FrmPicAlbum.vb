@@ -77,6 +77,8 @@ Public Class FrmPicAlbum
     End Sub
 
     Private Sub FrmPicAlbum_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' Releases the image files however the form was closed.
+        dRowAlbum_Sel_True()
         ChildR.Enabled = True
         ChildL1.Enabled = True
     End Sub
@@ -147,8 +149,7 @@ Public Class FrmPicAlbum
                         End Select
                         S_FileName = GetFolderPath(SubFolder.PHOTO_PIC) & "\" & dRow("FileNameE")
 
-                        ' The fallback path is loaded without an existence check; any exception
-                        ' ends the whole Try, leaving the later slots of the page unfilled.
+                        ' A file missing from both folders leaves its panel without a picture.
                         If IO.File.Exists(S_FileName) Then
                             ' Bitmap.FromFile keeps the file open until the image is disposed,
                             ' which dRowAlbum_Sel_True does before each page change and on close.
@@ -158,7 +159,7 @@ Public Class FrmPicAlbum
                         Else
                             If IS_MODE_COPY Then
                                 S_FileName = GetRealFolderPath(SubFolder.PHOTO_PIC) & "\" & dRow("FileNameE")
-                                PicMain.Image = System.Drawing.Bitmap.FromFile(IO.Path.GetFullPath(S_FileName))
+                                If IO.File.Exists(S_FileName) Then PicMain.Image = System.Drawing.Bitmap.FromFile(IO.Path.GetFullPath(S_FileName))
                                 PicMain.SizeMode = PictureBoxSizeMode.Zoom
                             End If
                         End If
@@ -169,7 +170,7 @@ Public Class FrmPicAlbum
             Next
 
             ' Next and Last are off only when the total falls inside the current page; with no
-            ' selection this test fails, so Next is turned off separately.
+            ' selection this test fails, so Next and Last are turned off separately.
             If (SelCnt > 6 * (Pic6Index)) And SelCnt <= 6 * (Pic6Index + 1) Then
                 cmdNext.Enabled = False
                 cmdLast.Enabled = False
@@ -179,6 +180,7 @@ Public Class FrmPicAlbum
             End If
             If SelCnt = 0 Then
                 cmdNext.Enabled = False
+                cmdLast.Enabled = False
             End If
 
             If Pic6Index = 0 Then
@@ -298,6 +300,7 @@ Public Class FrmPicAlbum
 
         PrtFont = New System.Drawing.Font("MS ゴシック", 10)
         e.Graphics.DrawString("", PrtFont, Brushes.Black, 20, 100)
+        PrtFont.Dispose()
 
     End Sub
 

@@ -481,7 +481,7 @@ Module Module1
         Dim MyDate As String = ""
 
         Try
-            Dim img As New System.Drawing.Bitmap(imgFile)
+            Using img As New System.Drawing.Bitmap(imgFile)
             For Each PropItem As PropertyItem In img.PropertyItems
                 ' Tag 0x9003 is the EXIF original date-time, stored as ASCII text such as
                 ' "2000:06:30 12:00:00" with a trailing NUL, which is trimmed before parsing.
@@ -496,7 +496,7 @@ Module Module1
                 End If
 
             Next
-            img.Dispose()
+            End Using
 
             If MyDate <> "" Then
                 GetExifDate = MyDate
@@ -990,7 +990,7 @@ Module Module1
                     backupStep = 3
                     '高速モードでは写真フォルダを残す。
                     For Each dirs As String In System.IO.Directory.GetDirectories(GetRealFolderPath(SubFolder.ROOT), "*", SearchOption.TopDirectoryOnly)
-                        If (dirs.IndexOf("写真") = -1) Then
+                        If (Path.GetFileName(dirs).IndexOf("写真") = -1) Then
                             My.Computer.FileSystem.MoveDirectory(dirs, GetAppBackupFolderPath & "\" & (New DirectoryInfo(dirs).Name), FileIO.UIOption.AllDialogs) 'バックアップフォルダへ全てを移動
                         End If
                     Next

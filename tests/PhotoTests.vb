@@ -275,21 +275,120 @@ Public Class PhotoTests
     End Sub
 
     <Fact>
-    Public Sub AMissingPhotoIsRelinkedAndSavedFromTheErrorList()
+    Public Sub MissingPhotosAreRelinkedOneAfterAnotherInTheSortedErrorListAndSaved()
         Dim folder As String = IndexTests.NewWorkFolder()
-        Dim replacement As String = Photos("差替.jpg")(0)
-        Using dialogs As New Dialogs(replacement)
+        Dim replacements As String() = Photos("差替.jpg", "差替2.jpg")
+        Using dialogs As New Dialogs(replacements(0), DialogResult.OK, replacements(1))
             dialogs.OnAppDialog = Sub(err)
                                       With CType(err, FrmPhotoPicErr)
+                                          .DataGridView1.Sort(.DataGridView1.Columns(1), ComponentModel.ListSortDirection.Descending)
+                                          FolderTests.ClickCell(.DataGridView1, 3, 0)
                                           FolderTests.ClickCell(.DataGridView1, 3, 0)
                                           .cmdEnd.PerformClick()
                                       End With
                                   End Sub
-            OpenPhotos(folder, Record("001欠落.jpg")).Close()
-            Assert.Contains("選択したファイルを登録しました。", dialogs.Messages)
+            OpenPhotos(folder, Record("001欠落.jpg") & Record("002欠落.jpg")).Close()
+            Assert.Equal(2, Linq.Enumerable.Count(dialogs.Messages, Function(m) m = "選択したファイルを登録しました。"))
         End Using
-        Assert.Equal({"001差替.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
-        Assert.Contains("<写真ファイル名>001差替.jpg</写真ファイル名>", File.ReadAllText(folder & "/写真/写真管理.xml", SJIS))
+        Assert.Equal({"001差替2.jpg", "002差替.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+        Assert.Contains("<写真ファイル名>001差替2.jpg</写真ファイル名>", File.ReadAllText(folder & "/写真/写真管理.xml", SJIS))
+    End Sub
+
+    <Fact>
+    Public Sub ARecordWithoutMajorCategoryAndAQuotedNameKeepTheirItems()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        Directory.CreateDirectory(folder & "/写真/参考図ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001a’b.jpg")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002c.jpg")
+        File.Copy("data/exif.jpg", folder & "/写真/参考図ファイル/図.jpg")
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001a’b.jpg", "図.jpg") & Record("002c.jpg").Replace("<写真-大分類>工事</写真-大分類>", ""))
+            Assert.Equal({"工事", "工事"}, Column("Daibunrui"))
+            Assert.True(frm.Enabled)
+            frm.MakeXML_D_Photo_Save()
+            frm.Close()
+        End Using
+        Assert.Contains("<参考図ファイル名>図.jpg</参考図ファイル名>", File.ReadAllText(folder & "/写真/写真管理.xml", SJIS))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAndPasteLeaveTheFileNameAndTheRepresentativeColumn()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            FolderTests.Drop(frm.DataGridView1, Photos("a.jpg"))
+            Dim keyDown = Sub(key As Keys) GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                               Invoke(frm.DataGridView1, {New KeyEventArgs(key)})
+            With frm.DataGridView1
+                .CurrentCell = .Item(4, 0)
+                .Item(3, 0).Selected = True
+                keyDown(Keys.Delete)
+                .ClearSelection()
+                .CurrentCell = .Item(12, 0)
+                Clipboard.SetText("橋" & vbTab & "2025-07-01" & vbTab & "x")
+                keyDown(Keys.Control Or Keys.V)
+                Assert.Equal({"001a.jpg", "橋", "2025-07-01", ""}, {CStr(.Item(3, 0).Value), CStr(.Item(12, 0).Value), CStr(.Item(13, 0).Value), .Item(14, 0).Value.ToString()})
+            End With
+            frm.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeletingBesideARecordWithoutAFileNameRenumbersTheRest()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Directory.CreateDirectory(folder & "/写真/写真ファイル")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001" & tag & ".jpg")
+        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/003c.jpg")
+        Using dialogs As New Dialogs(DialogResult.Yes) With {.OnAppDialog = Sub(err) err.Close()}
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001" & tag & ".jpg") & Record("xxx").Replace(">xxx<", "><") & Record("003c.jpg"))
+            frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(0, 0)
+            frm.DataGridView1.Item(0, 0).Value = True
+            frm.cmdDel.PerformClick()
+            Assert.True(frm.Enabled)
+            frm.Close()
+        End Using
+        Assert.Equal({"002c.jpg"}, FilesIn(folder & "/写真/写真ファイル"))
+    End Sub
+
+    <Fact>
+    Public Sub AFailingRenumberingIsReportedAndGivesTheScreenBack()
+        Dim table As New DataTable()
+        table.Columns.Add("FileNameE")
+        table.Rows.Add("001a.jpg")
+        Using dialogs As New Dialogs(), frm As New Form()
+            RenameFileName_Photo(frm, table)
+            Assert.True(frm.Enabled)
+            Assert.Single(dialogs.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnImportWhoseCopyFailsIsReportedAndNotTakenAsDone()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim other As String = IndexTests.NewWorkFolder()
+        Directory.CreateDirectory(other & "/写真/写真ファイル")
+        File.Copy("data/exif.jpg", other & "/写真/写真ファイル/001p1.jpg")
+        File.WriteAllText(other & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & Record("001p1.jpg") & "</photodata>", SJIS)
+        Using dialogs As New Dialogs(other & "/写真/写真管理.xml")
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            Diagnostics.Process.Start("chattr", "+i " & folder & "/写真/写真ファイル").WaitForExit()
+            dialogs.OnAppDialog = Sub(import)
+                                      With CType(import, FrmPhotoPicImport)
+                                          .cmdOpen.PerformClick()
+                                          .cmdLoad.PerformClick()
+                                          .cmdImport.PerformClick()
+                                          Assert.True(.Enabled)
+                                          .Close()
+                                      End With
+                                  End Sub
+            frm.cmdImportPic.PerformClick()
+            Diagnostics.Process.Start("chattr", "-i " & folder & "/写真/写真ファイル").WaitForExit()
+            frm.Close()
+            Assert.DoesNotContain("写真を取り込みました。", dialogs.Messages)
+            Assert.Contains(dialogs.Messages, Function(m) m.EndsWith("エラーの詳細はLogフォルダに保存されました。"))
+        End Using
     End Sub
 
     <Fact>
