@@ -23,10 +23,8 @@ Friend Class Dialogs
     End Sub
 
     Private Sub Answer() Handles _timer.Tick
-        ' A dialog that has closed is answered again when it opens again.
-        _answered.RemoveWhere(Function(f) Not f.Visible)
         For Each frm As Form In Linq.Enumerable.ToArray(Linq.Enumerable.Cast(Of Form)(Application.OpenForms))
-            If frm.Visible AndAlso frm.Modal AndAlso frm.GetType().Assembly Is GetType(Form).Assembly AndAlso _answered.Add(frm) Then
+            If frm.Visible AndAlso frm.Modal AndAlso frm.GetType().Assembly Is GetType(Form).Assembly AndAlso Take(frm) Then
                 Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
                 Dim answer As Object = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.OK)
@@ -40,7 +38,7 @@ Friend Class Dialogs
                 End If
                 Return
             ElseIf frm.Visible AndAlso frm.Modal AndAlso OnAppDialog IsNot Nothing AndAlso frm IsNot MDIParentForm AndAlso
-                    frm.GetType().Assembly Is GetType(MDIParent).Assembly AndAlso _answered.Add(frm) Then
+                    frm.GetType().Assembly Is GetType(MDIParent).Assembly AndAlso Take(frm) Then
                 frm.BeginInvoke(New MethodInvoker(Sub() OnAppDialog(frm)))
                 Return
             End If
@@ -51,6 +49,13 @@ Friend Class Dialogs
             MDIParentForm.BeginInvoke(New MethodInvoker(AddressOf InMainWindow))
         End If
     End Sub
+
+    ''' <summary>True the first time the form is seen while shown; once hidden, it is answered again when it opens again.</summary>
+    Private Function Take(ByVal frm As Form) As Boolean
+        If Not _answered.Add(frm) Then Return False
+        AddHandler frm.VisibleChanged, Sub() If Not frm.Visible Then _answered.Remove(frm)
+        Return True
+    End Function
 
     Private Sub InMainWindow()
         If OnMainWindow IsNot Nothing Then OnMainWindow()

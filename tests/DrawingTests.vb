@@ -72,6 +72,64 @@ Public Class DrawingTests
     End Sub
 
     <Fact>
+    Public Sub DeletingARecordFromTheErrorListKeepsTheOthersOnTheirRecords()
+        Dim folder As String = Nothing
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim left As New List(Of Integer)
+        Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a" & tag & ".pdf", "b" & tag & ".pdf", "c" & tag & ".pdf"))
+            File.Delete(folder & "/図面/001a" & tag & ".pdf")
+            File.Delete(folder & "/図面/003c" & tag & ".pdf")
+            dialogs.OnAppDialog = Sub(dialog)
+                                      If TypeOf dialog Is FrmPhotoPicErrDlg Then
+                                          CType(dialog, FrmPhotoPicErrDlg).cmdDel.PerformClick()
+                                          Return
+                                      End If
+                                      With CType(dialog, FrmPhotoPicErr)
+                                          For Each row As DataRow In .MyTableErr.Rows
+                                              row("Sel") = CStr(row("Serial")) = "003"
+                                          Next
+                                          .cmdDel.PerformClick()
+                                          For Each row As DataRow In .MyTableErr.Rows
+                                              left.Add(CInt(row("dsRow")))
+                                          Next
+                                      End With
+                                      dialog.Close()
+                                  End Sub
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            Assert.Equal({"001a" & tag & ".pdf", "002b" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
+        End Using
+        Assert.Equal({0}, left)
+    End Sub
+
+    <Fact>
+    Public Sub ARenumberingMoveThatFailsLeavesTheRowOnItsFile()
+        Dim folder As String = Nothing
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)
+            FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a" & tag & ".pdf", "b" & tag & ".pdf"))
+            File.Delete(folder & "/図面/001a" & tag & ".pdf")
+            File.WriteAllText(folder & "/図面/001b" & tag & ".pdf", "")
+            dialogs.OnAppDialog = Sub(dialog)
+                                      If TypeOf dialog Is FrmPhotoPicErrDlg Then
+                                          CType(dialog, FrmPhotoPicErrDlg).cmdDel.PerformClick()
+                                          Return
+                                      End If
+                                      With CType(dialog, FrmPhotoPicErr)
+                                          For Each row As DataRow In .MyTableErr.Rows
+                                              row("Sel") = CStr(row("Serial")) = "001"
+                                          Next
+                                          .cmdDel.PerformClick()
+                                      End With
+                                      dialog.Close()
+                                  End Sub
+            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            Assert.Equal({"002b" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
+            Assert.Equal(2, dialogs.Messages.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PastRow999TheFirstTwoDigitsBecomeALetter()
         Dim folder As String = Nothing
         Using dialogs As New Dialogs(), frm As FrmDrawing = OpenDrawings(folder)

@@ -120,6 +120,31 @@ Public Class OutputTests
     End Sub
 
     <Fact>
+    Public Sub AnAlbumPageWithAPhotoMissingInCopyModeShowsTheRest()
+        OpenIndex("業務管理")
+        Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim shown As New List(Of String)
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = PhotoTests.OpenPhotos(Path.GetDirectoryName(getRealIndexXmlPath().Replace("\", "/")))
+            FolderTests.Drop(frm.DataGridView1, PhotoTests.Photos("a" & tag & ".jpg", "b" & tag & ".jpg", "c" & tag & ".jpg"))
+            frm.cmdSelectAll.PerformClick()
+            File.Delete(M_Path.GetFolderPath(SubFolder.PHOTO_PIC) & "\002b" & tag & ".jpg")
+            IS_MODE_COPY = True
+            dialogs.OnAppDialog = Sub(album)
+                                      shown.Add(CType(album, FrmPicAlbum).Label1.Text)
+                                      For Each box In {"PicMain1", "PicMain2", "PicMain3"}
+                                          shown.Add(CStr(CType(album.Controls.Find(box, True)(0), PictureBox).Image IsNot Nothing))
+                                      Next
+                                      album.Close()
+                                  End Sub
+            frm.cmdShow.PerformClick()
+            IS_MODE_COPY = False
+            frm.Close()
+        End Using
+        Assert.Equal({"／1 ページ", "True", "False", "True"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub TheIndexPutsThreePhotosARow()
         Dim text As String = AlbumOutput(Function(album) album.cmdPrintIndex)
         Assert.Contains("001a.jpg at (20, 37) size", text)

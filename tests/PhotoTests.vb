@@ -106,6 +106,39 @@ Public Class PhotoTests
     End Sub
 
     <Fact>
+    Public Sub ARowDraggedBelowTheLastRowGoesToTheEnd()
+        Dim folder As String = IndexTests.NewWorkFolder()
+        Dim order As New List(Of String)
+        Using dialogs As New Dialogs()
+            Dim frm As FrmPhotoPIC = OpenPhotos(folder)
+            FolderTests.Drop(frm.DataGridView1, Photos("a.jpg", "b.jpg", "c.jpg"))
+            dialogs.OnAppDialog = Sub(dialog)
+                                      With CType(dialog, FrmPhotoPicSort).DataGridView1
+                                          Dim raise = Sub(handler As String, args As EventArgs) GetType(Control).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.Controls.Find("DataGridView1", True)(0), {args})
+                                          .ClearSelection()
+                                          .Rows(0).Selected = True
+                                          raise("OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, .GetRowDisplayRectangle(0, True).Y + 2, 0))
+                                          Dim below As Drawing.Point = .PointToScreen(New Drawing.Point(10, .Height - 5))
+                                          Dim drag As New DragEventArgs(New DataObject(.Rows(0)), 0, below.X, below.Y, DragDropEffects.Move, DragDropEffects.Move)
+                                          Try
+                                              raise("OnDragOver", drag)
+                                              raise("OnDragDrop", drag)
+                                          Catch ex As Reflection.TargetInvocationException
+                                              order.Add(ex.InnerException.GetType().Name)
+                                          End Try
+                                          For Each row As DataRow In CType(.DataSource, DataTable).Rows
+                                              order.Add(CStr(row("FileNameE")))
+                                          Next
+                                      End With
+                                      CType(dialog, FrmPhotoPicSort).cmdClose.PerformClick()
+                                  End Sub
+            frm.cmdSort.PerformClick()
+            frm.Close()
+        End Using
+        Assert.Equal({"002b.jpg", "003c.jpg", "001a.jpg"}, order)
+    End Sub
+
+    <Fact>
     Public Sub SwitchingOnSortingSavesThePhotosIntoTheDeliveryFolder()
         Dim folder As String = Path.GetDirectoryName(IndexTests.WriteIndex("業務管理", "市道改良設計", "K2020-04").Replace("\", "/"))
         Directory.CreateDirectory(folder & "/写真/写真ファイル")
@@ -181,13 +214,16 @@ Public Class PhotoTests
         Directory.CreateDirectory(Path.GetDirectoryName(other & "/" & xmlName))
         File.WriteAllText(other & "/" & xmlName, "<?xml version=""1.0"" encoding=""shift_jis""?><photodata><写真情報><写真ファイル情報><写真ファイル名>" & source &
             "</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>一</写真タイトル></撮影工種区分></写真情報></photodata>", SJIS)
-        Using dialogs As New Dialogs(other & "/" & xmlName)
+        ' After the list is loaded, a pick of a file of another name is refused and leaves it as it was.
+        File.WriteAllText(other & "/other.xml", "")
+        Using dialogs As New Dialogs(other & "/" & xmlName, other & "/other.xml", DialogResult.OK)
             Dim frm As FrmPhotoPIC = OpenPhotos(folder)
             FolderTests.Drop(frm.DataGridView1, Photos("既存.jpg"))
             dialogs.OnAppDialog = Sub(import)
                                       With CType(import, FrmPhotoPicImport)
                                           .cmdOpen.PerformClick()
                                           .cmdLoad.PerformClick()
+                                          .cmdOpen.PerformClick()
                                           .cmdImport.PerformClick()
                                       End With
                                   End Sub
