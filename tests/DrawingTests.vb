@@ -22,6 +22,31 @@ Public Class DrawingTests
         Return Linq.Enumerable.ToArray(Linq.Enumerable.Select(Linq.Enumerable.Cast(Of DataGridViewRow)(grid.Rows), Function(r) CStr(r.Cells(column).Value)))
     End Function
 
+    ''' <summary>Returning to the screen, as when a dialog over it closes.</summary>
+    Private Shared Sub Activate(ByVal frm As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Ticks the error rows of the serial and deletes them with the error list's 削除, adding the dsRow of the rows left.</summary>
+    Private Shared Function DeleteFromErrorList(ByVal serial As String, ByVal left As List(Of Integer)) As Action(Of Form)
+        Return Sub(dialog)
+                   If TypeOf dialog Is FrmPhotoPicErrDlg Then
+                       CType(dialog, FrmPhotoPicErrDlg).cmdDel.PerformClick()
+                       Return
+                   End If
+                   With CType(dialog, FrmPhotoPicErr)
+                       For Each row As DataRow In .MyTableErr.Rows
+                           row("Sel") = CStr(row("Serial")) = serial
+                       Next
+                       .cmdDel.PerformClick()
+                       For Each row As DataRow In .MyTableErr.Rows
+                           left.Add(CInt(row("dsRow")))
+                       Next
+                   End With
+                   dialog.Close()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub DrawingsAreNumberedMovedDeletedAndSaved()
         Dim folder As String = Nothing
@@ -65,7 +90,7 @@ Public Class DrawingTests
                                       err.Close()
                                   End Sub
             For Each activation In {1, 2}
-                GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+                Activate(frm)
             Next
         End Using
         Assert.Equal({":stray.pdf", "002:", ":stray.pdf", "002:"}, errors)
@@ -80,23 +105,8 @@ Public Class DrawingTests
             FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a" & tag & ".pdf", "b" & tag & ".pdf", "c" & tag & ".pdf"))
             File.Delete(folder & "/図面/001a" & tag & ".pdf")
             File.Delete(folder & "/図面/003c" & tag & ".pdf")
-            dialogs.OnAppDialog = Sub(dialog)
-                                      If TypeOf dialog Is FrmPhotoPicErrDlg Then
-                                          CType(dialog, FrmPhotoPicErrDlg).cmdDel.PerformClick()
-                                          Return
-                                      End If
-                                      With CType(dialog, FrmPhotoPicErr)
-                                          For Each row As DataRow In .MyTableErr.Rows
-                                              row("Sel") = CStr(row("Serial")) = "003"
-                                          Next
-                                          .cmdDel.PerformClick()
-                                          For Each row As DataRow In .MyTableErr.Rows
-                                              left.Add(CInt(row("dsRow")))
-                                          Next
-                                      End With
-                                      dialog.Close()
-                                  End Sub
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            dialogs.OnAppDialog = DeleteFromErrorList("003", left)
+            Activate(frm)
             Assert.Equal({"001a" & tag & ".pdf", "002b" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
         End Using
         Assert.Equal({0}, left)
@@ -110,20 +120,8 @@ Public Class DrawingTests
             FolderTests.Drop(frm.DataGridView1, FolderTests.Sources("a" & tag & ".pdf", "b" & tag & ".pdf"))
             File.Delete(folder & "/図面/001a" & tag & ".pdf")
             File.WriteAllText(folder & "/図面/001b" & tag & ".pdf", "")
-            dialogs.OnAppDialog = Sub(dialog)
-                                      If TypeOf dialog Is FrmPhotoPicErrDlg Then
-                                          CType(dialog, FrmPhotoPicErrDlg).cmdDel.PerformClick()
-                                          Return
-                                      End If
-                                      With CType(dialog, FrmPhotoPicErr)
-                                          For Each row As DataRow In .MyTableErr.Rows
-                                              row("Sel") = CStr(row("Serial")) = "001"
-                                          Next
-                                          .cmdDel.PerformClick()
-                                      End With
-                                      dialog.Close()
-                                  End Sub
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+            dialogs.OnAppDialog = DeleteFromErrorList("001", New List(Of Integer))
+            Activate(frm)
             Assert.Equal({"002b" & tag & ".pdf"}, Listed(frm.DataGridView1, 3))
             Assert.Equal(2, dialogs.Messages.Count)
         End Using
