@@ -31,6 +31,16 @@ Public Class PhotoTests
                                                                       End Function))
     End Function
 
+    ''' <summary>A new work folder holding a copy of the test JPEG at each path given below it.</summary>
+    Private Shared Function FolderWith(ByVal ParamArray pictures() As String) As String
+        Dim folder As String = IndexTests.NewWorkFolder()
+        For Each picture In pictures
+            Directory.CreateDirectory(Path.GetDirectoryName(folder & "/" & picture))
+            File.Copy("data/exif.jpg", folder & "/" & picture)
+        Next
+        Return folder
+    End Function
+
     ''' <summary>One 写真情報 as the program writes it, with a reference drawing when one is named.</summary>
     Private Shared Function Record(ByVal fileName As String, Optional ByVal drawing As String = "") As String
         Return "<写真情報><写真ファイル情報><写真ファイル名>" & fileName & "</写真ファイル名><写真ファイル日本語名>" & fileName.Substring(3) &
@@ -158,10 +168,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub RepresentativeTicksAreDrawnAndSaved()
-        Dim folder As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(folder & "/写真/写真ファイル")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001代表.jpg")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002他.jpg")
+        Dim folder As String = FolderWith("写真/写真ファイル/001代表.jpg", "写真/写真ファイル/002他.jpg")
         Dim cells As New List(Of String)
         Using dialogs As New Dialogs()
             Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001代表.jpg").Replace("<代表写真>0", "<代表写真>1") & Record("002他.jpg"))
@@ -188,9 +195,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub AFileWithoutARowAndARowWithoutAFileAreReported()
-        Dim folder As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(folder & "/写真/写真ファイル")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002余分.jpg")
+        Dim folder As String = FolderWith("写真/写真ファイル/002余分.jpg")
         Dim errors As New List(Of String)
         Using dialogs As New Dialogs() With {.OnAppDialog = Sub(err)
                                                                  For Each row As DataRow In CType(err, FrmPhotoPicErr).MyTableErr.Rows
@@ -208,9 +213,7 @@ Public Class PhotoTests
     <InlineData("PHOTO.XML", "PIC", "P0000001.JPG", "002P0000001.JPG")>
     Public Sub PhotosAreImportedFromAnotherPhotoXml(ByVal xmlName As String, ByVal picFolder As String, ByVal source As String, ByVal imported As String)
         Dim folder As String = IndexTests.NewWorkFolder()
-        Dim other As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(other & "/" & picFolder)
-        File.Copy("data/exif.jpg", other & "/" & picFolder & "/" & source)
+        Dim other As String = FolderWith(picFolder & "/" & source)
         Directory.CreateDirectory(Path.GetDirectoryName(other & "/" & xmlName))
         File.WriteAllText(other & "/" & xmlName, "<?xml version=""1.0"" encoding=""shift_jis""?><photodata><写真情報><写真ファイル情報><写真ファイル名>" & source &
             "</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>一</写真タイトル></撮影工種区分></写真情報></photodata>", SJIS)
@@ -237,14 +240,8 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub AnImportWithAReferenceDrawingOfARegisteredNameStops()
-        Dim folder As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(folder & "/写真/写真ファイル")
-        Directory.CreateDirectory(folder & "/写真/参考図ファイル")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001現場.jpg")
-        File.Copy("data/exif.jpg", folder & "/写真/参考図ファイル/位置図.jpg")
-        Dim other As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(other & "/写真/参考図ファイル")
-        File.Copy("data/exif.jpg", other & "/写真/参考図ファイル/位置図.jpg")
+        Dim folder As String = FolderWith("写真/写真ファイル/001現場.jpg", "写真/参考図ファイル/位置図.jpg")
+        Dim other As String = FolderWith("写真/参考図ファイル/位置図.jpg")
         File.WriteAllText(other & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & Record("001別.jpg", "位置図.jpg") & "</photodata>", SJIS)
         Using dialogs As New Dialogs(other & "/写真/写真管理.xml")
             Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001現場.jpg", "位置図.jpg"))
@@ -332,12 +329,7 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub ARecordWithoutMajorCategoryAndAQuotedNameKeepTheirItems()
-        Dim folder As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(folder & "/写真/写真ファイル")
-        Directory.CreateDirectory(folder & "/写真/参考図ファイル")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001a’b.jpg")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/002c.jpg")
-        File.Copy("data/exif.jpg", folder & "/写真/参考図ファイル/図.jpg")
+        Dim folder As String = FolderWith("写真/写真ファイル/001a’b.jpg", "写真/写真ファイル/002c.jpg", "写真/参考図ファイル/図.jpg")
         Using dialogs As New Dialogs()
             Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001a’b.jpg", "図.jpg") & Record("002c.jpg").Replace("<写真-大分類>工事</写真-大分類>", ""))
             Assert.Equal({"工事", "工事"}, Column("Daibunrui"))
@@ -372,11 +364,8 @@ Public Class PhotoTests
 
     <Fact>
     Public Sub DeletingBesideARecordWithoutAFileNameRenumbersTheRest()
-        Dim folder As String = IndexTests.NewWorkFolder()
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 6)
-        Directory.CreateDirectory(folder & "/写真/写真ファイル")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/001" & tag & ".jpg")
-        File.Copy("data/exif.jpg", folder & "/写真/写真ファイル/003c.jpg")
+        Dim folder As String = FolderWith("写真/写真ファイル/001" & tag & ".jpg", "写真/写真ファイル/003c.jpg")
         Using dialogs As New Dialogs(DialogResult.Yes) With {.OnAppDialog = Sub(err) err.Close()}
             Dim frm As FrmPhotoPIC = OpenPhotos(folder, Record("001" & tag & ".jpg") & Record("xxx").Replace(">xxx<", "><") & Record("003c.jpg"))
             frm.DataGridView1.CurrentCell = frm.DataGridView1.Item(0, 0)
@@ -403,9 +392,7 @@ Public Class PhotoTests
     <Fact>
     Public Sub AnImportWhoseCopyFailsIsReportedAndNotTakenAsDone()
         Dim folder As String = IndexTests.NewWorkFolder()
-        Dim other As String = IndexTests.NewWorkFolder()
-        Directory.CreateDirectory(other & "/写真/写真ファイル")
-        File.Copy("data/exif.jpg", other & "/写真/写真ファイル/001p1.jpg")
+        Dim other As String = FolderWith("写真/写真ファイル/001p1.jpg")
         File.WriteAllText(other & "/写真/写真管理.xml", "<?xml version=""1.0"" encoding=""shift_jis""?><photodata>" & Record("001p1.jpg") & "</photodata>", SJIS)
         Using dialogs As New Dialogs(other & "/写真/写真管理.xml")
             Dim frm As FrmPhotoPIC = OpenPhotos(folder)
