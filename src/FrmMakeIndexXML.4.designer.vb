@@ -1,4 +1,0 @@
-Partial Class FrmMakeIndexXML
-    Inherits System.Windows.Forms.Form
-
-End Class
