@@ -481,10 +481,10 @@ Public Class FrmDataCheck
         Dim Jusho As String                     '住所
         Dim Start_Date As String                '履行期間始期
         Dim End_Date As String                  '履行期間終期
-        Dim Startpos_Latitude As String         '西側境界座標経度
-        Dim Endpos_Latitude As String           '東側境界座標経度
-        Dim Startpos_Longitude As String        '北側境界座標緯度
-        Dim Endpos_Longitude As String          '南側境界座標緯度
+        Dim Startpos_Longitude As String        '西側境界座標経度
+        Dim Endpos_Longitude As String          '東側境界座標経度
+        Dim Startpos_Latitude As String         '北側境界座標緯度
+        Dim Endpos_Latitude As String           '南側境界座標緯度
         Dim Kouji_Name As String                '工事名称
         Dim Kouji_Class1 As String              '工事分野
         Dim Kouji_Class2 As String              '工事業種
@@ -495,7 +495,7 @@ Public Class FrmDataCheck
         Dim Gyomu_Detail As String              '業務概要
         Dim Buka_Name As String                 '部課名
         Dim Contractor As String                '受注者名
-        Dim Class1 As String                    '事業種別
+        Dim Jigyo_Shubetsu As String            '事業種別
         Dim Kouji_Kasetsu As String             '工事施設名称
         Dim Gyomu_Kasetsu As String             '施設名称
 
@@ -715,66 +715,66 @@ Public Class FrmDataCheck
             End If
 
             '西側境界座標経度
-            Startpos_Latitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
+            Startpos_Longitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
             ' Coordinates must be 1 to 8 ASCII digits. There is no lower bound beyond being
             ' non-empty.
-            If Startpos_Latitude.Length = 0 Then
+            If Startpos_Longitude.Length = 0 Then
                 MyCode = "DX300"
                 MyMsg = "西側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Latitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Longitude, "^[0-9]+$") = False Then
                 MyCode = "DX302"
                 MyMsg = "西側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
                 MyCode = "DX301"
                 MyMsg = "西側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '東側境界座標経度
-            Endpos_Latitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
-            If Endpos_Latitude.Length = 0 Then
+            Endpos_Longitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
+            If Endpos_Longitude.Length = 0 Then
                 MyCode = "DX310"
                 MyMsg = "東側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Latitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Longitude, "^[0-9]+$") = False Then
                 MyCode = "DX312"
                 MyMsg = "東側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
                 MyCode = "DX311"
                 MyMsg = "東側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '北側境界座標緯度
-            Startpos_Longitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
-            If Startpos_Longitude.Length = 0 Then
+            Startpos_Latitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
+            If Startpos_Latitude.Length = 0 Then
                 MyCode = "DX320"
                 MyMsg = "北側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Longitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Latitude, "^[0-9]+$") = False Then
                 MyCode = "DX322"
                 MyMsg = "北側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
                 MyCode = "DX321"
                 MyMsg = "北側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '南側境界座標緯度
-            Endpos_Longitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
-            If Endpos_Longitude.Length = 0 Then
+            Endpos_Latitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
+            If Endpos_Latitude.Length = 0 Then
                 MyCode = "DX330"
                 MyMsg = "南側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Longitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Latitude, "^[0-9]+$") = False Then
                 MyCode = "DX332"
                 MyMsg = "南側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
                 MyCode = "DX331"
                 MyMsg = "南側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -880,16 +880,16 @@ Public Class FrmDataCheck
             End If
 
             '事業種別
-            Class1 = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
-            If Class1.Length = 0 Then
+            Jigyo_Shubetsu = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
+            If Jigyo_Shubetsu.Length = 0 Then
                 MyCode = "DX800"
                 MyMsg = "事業種別が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Class1, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Jigyo_Shubetsu, "^[0-9]+$") = False Then
                 MyCode = "DX802"
                 MyMsg = "事業種別は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Class1.ToString) <> 1 Then
+            ElseIf LenB(Jigyo_Shubetsu.ToString) <> 1 Then
                 MyCode = "DX801"
                 MyMsg = "事業種別は1文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1330,64 +1330,64 @@ Public Class FrmDataCheck
             End If
 
             '西側境界座標
-            Startpos_Latitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
-            If Startpos_Latitude.Length = 0 Then
+            Startpos_Longitude = Root?.GetElementsByTagName("西側境界座標経度").Item(0)?.InnerText & ""
+            If Startpos_Longitude.Length = 0 Then
                 MyCode = "CX400"
                 MyMsg = "西側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Latitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Longitude, "^[0-9]+$") = False Then
                 MyCode = "CX402"
                 MyMsg = "西側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
                 MyCode = "CX401"
                 MyMsg = "西側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '東側境界座標
-            Endpos_Latitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
-            If Endpos_Latitude.Length = 0 Then
+            Endpos_Longitude = Root?.GetElementsByTagName("東側境界座標経度").Item(0)?.InnerText & ""
+            If Endpos_Longitude.Length = 0 Then
                 MyCode = "CX410"
                 MyMsg = "東側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Latitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Longitude, "^[0-9]+$") = False Then
                 MyCode = "CX412"
                 MyMsg = "東側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
                 MyCode = "CX411"
                 MyMsg = "東側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '北側境界座標緯度
-            Startpos_Longitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
-            If Startpos_Longitude.Length = 0 Then
+            Startpos_Latitude = Root?.GetElementsByTagName("北側境界座標緯度").Item(0)?.InnerText & ""
+            If Startpos_Latitude.Length = 0 Then
                 MyCode = "CX420"
                 MyMsg = "北側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Longitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Startpos_Latitude, "^[0-9]+$") = False Then
                 MyCode = "CX422"
                 MyMsg = "北側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
                 MyCode = "CX421"
                 MyMsg = "北側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '南側境界座標緯度
-            Endpos_Longitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
-            If Endpos_Longitude.Length = 0 Then
+            Endpos_Latitude = Root?.GetElementsByTagName("南側境界座標緯度").Item(0)?.InnerText & ""
+            If Endpos_Latitude.Length = 0 Then
                 MyCode = "CX430"
                 MyMsg = "南側境界座標経度が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Longitude, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Endpos_Latitude, "^[0-9]+$") = False Then
                 MyCode = "CX432"
                 MyMsg = "南側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
                 MyCode = "CX431"
                 MyMsg = "南側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1441,17 +1441,17 @@ Public Class FrmDataCheck
             End If
 
             '事業種別
-            Class1 = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
+            Jigyo_Shubetsu = Root?.GetElementsByTagName("事業種別").Item(0)?.InnerText & ""
             ' 事業種別 must be a single ASCII digit in both modes.
-            If Class1.Length = 0 Then
+            If Jigyo_Shubetsu.Length = 0 Then
                 MyCode = "CX800"
                 MyMsg = "事業種別が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Class1, "^[0-9]+$") = False Then
+            ElseIf System.Text.RegularExpressions.Regex.IsMatch(Jigyo_Shubetsu, "^[0-9]+$") = False Then
                 MyCode = "CX802"
                 MyMsg = "事業種別は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Class1.ToString) <> 1 Then
+            ElseIf LenB(Jigyo_Shubetsu.ToString) <> 1 Then
                 MyCode = "CX801"
                 MyMsg = "事業種別は1文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)

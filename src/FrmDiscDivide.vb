@@ -167,7 +167,7 @@ Public Class FrmDiscDivide
                     sumSize = nowSize
                 End If
 
-                SourcePath = Path.GetFileName(Files(FileCount))
+                DestPath = Path.GetFileName(Files(FileCount))
 
                 ' The first case that matches wins, and matching is by substring, so the order of
                 ' cases decides where a file goes when its path contains more than one of these
@@ -175,42 +175,42 @@ Public Class FrmDiscDivide
                 Select Case True
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.PHOTO_PIC)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.PHOTO_PIC) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.PHOTO_PIC) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.PHOTO_DRA)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.PHOTO_DRA) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.PHOTO_DRA) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.DRAWING)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.DRAWING) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.DRAWING) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.REPORT_ORI)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.REPORT_ORI) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.REPORT_ORI) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.REPORT)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.REPORT) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.REPORT) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_BED)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_BED) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_BED) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_BRG)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_BRG) & "\" & SourcePath
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_BRG) & "\" & DestPath
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_STB)) >= 0
                         If VersionStr = "K2020-04" Then
-                            SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_STB) & "\" & SourcePath
+                            DestPath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_STB) & "\" & DestPath
                         Else
-                            SourcePath = ""
+                            DestPath = ""
                         End If
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.BORING_OTHRS)) >= 0
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_OTHRS) & "\" & SourcePath
-                        Dim Phurse As String
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_OTHRS) & "\" & DestPath
+                        Dim RelativePath As String
                         ' The remainder keeps the subfolder layout, for example root\X\a\b.pdf
                         ' gives \a\b.pdf.
-                        Phurse = Files(FileCount).Substring(GetRealFolderPath(SubFolder.BORING_OTHRS).Length)
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_OTHRS) & Phurse
+                        RelativePath = Files(FileCount).Substring(GetRealFolderPath(SubFolder.BORING_OTHRS).Length)
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.BORING_OTHRS) & RelativePath
                         Dim tmpPath As String
-                        tmpPath = Path.GetDirectoryName(SourcePath)
+                        tmpPath = Path.GetDirectoryName(DestPath)
 
                         ' GetDivideFolder only creates the top-level folders, so nested ones are
                         ' made here.
@@ -219,12 +219,12 @@ Public Class FrmDiscDivide
                         End If
 
                     Case Files(FileCount).IndexOf(GetRealFolderPath(SubFolder.OTHRS)) >= 0
-                        Dim Phrase As String 'その他フォルダに格納されているフォルダ構成を移行するための変数
-                        Phrase = Files(FileCount).Substring(GetRealFolderPath(SubFolder.OTHRS).Length)
+                        Dim RelativePath As String 'その他フォルダに格納されているフォルダ構成を移行するための変数
+                        RelativePath = Files(FileCount).Substring(GetRealFolderPath(SubFolder.OTHRS).Length)
 
-                        SourcePath = GetDivideFolderPath(DivideFolder, SubFolder.OTHRS) & Phrase
+                        DestPath = GetDivideFolderPath(DivideFolder, SubFolder.OTHRS) & RelativePath
                         Dim tmpPath As String
-                        tmpPath = Path.GetDirectoryName(SourcePath)
+                        tmpPath = Path.GetDirectoryName(DestPath)
 
                         If Directory.Exists(tmpPath) = False Then
                             Call Directory.CreateDirectory(tmpPath)
@@ -233,13 +233,13 @@ Public Class FrmDiscDivide
                     ' Files outside the listed folders are not copied but were already counted in
                     ' sumSize.
                     Case Else
-                        SourcePath = ""
+                        DestPath = ""
                 End Select
 
 
-                If SourcePath <> "" Then
+                If DestPath <> "" Then
                     ' Overwriting lets a rerun into the same output folder replace earlier copies.
-                    Call File.Copy(Files(FileCount), SourcePath, True)
+                    Call File.Copy(Files(FileCount), DestPath, True)
                 End If
             Next
 

@@ -245,21 +245,21 @@ Partial Public Class FrmMakeIndexXML
     Private Sub Init_MODE_NEW()
 
         Dim appF As String = My.Application.Info.DirectoryPath.ToString
-        Dim xmlFiel As String = ""
+        Dim xmlFile As String = ""
 
         If (M_IndexXML.MODE_Index_D) Then
 
-            xmlFiel = appF & "\業務管理.XML"
+            xmlFile = appF & "\業務管理.XML"
             Me.txtFolder.Text = "(未登録)"
 
         ElseIf (M_IndexXML.MODE_Index_C) Then
 
-            xmlFiel = appF & "\工事管理.XML"
+            xmlFile = appF & "\工事管理.XML"
             Me.txtFolderC.Text = "(未登録)"
 
         End If
 
-        M_IndexXML.ReadIndexXML(xmlFiel)
+        M_IndexXML.ReadIndexXML(xmlFile)
 
         Me.GroupBox2.Enabled = True
         Me.cmdUpdate.Enabled = True

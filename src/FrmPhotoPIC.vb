@@ -954,8 +954,8 @@ Public Class FrmPhotoPIC
         Try
             Dim dRow As DataRow
             Dim RowCnt As Integer
-            Dim TestInt As Integer
-            Dim TestStr As String
+            Dim LetterCode As Integer
+            Dim PrefixLetter As String
 
             ' 2020.2.4 設定件数早見表
             If dTable_Photo.Rows.Count >= 3599 Then
@@ -986,9 +986,9 @@ Public Class FrmPhotoPIC
                 ' long. The letter code is count / 100 + 55, followed by the last two digits of
                 ' the count. For 1000 this gives Chr(65) "A" and "00", so "A00". 1234 gives "C34",
                 ' and the 3599-row cap ends at "Z99".
-                TestInt = Fix(dTable_Photo.Rows.Count / 100) + 55
-                TestStr = Chr(TestInt)
-                dTable_Photo.Rows(RowCnt).Item("FileNameE") = TestStr & Format(dTable_Photo.Rows.Count, "0000").Substring(2, 2) & System.IO.Path.GetFileName(MyFullPath)
+                LetterCode = Fix(dTable_Photo.Rows.Count / 100) + 55
+                PrefixLetter = Chr(LetterCode)
+                dTable_Photo.Rows(RowCnt).Item("FileNameE") = PrefixLetter & Format(dTable_Photo.Rows.Count, "0000").Substring(2, 2) & System.IO.Path.GetFileName(MyFullPath)
             End If
 
             If dTable_Photo.Rows(RowCnt).Item("FileNameE") Is Nothing Then
@@ -1446,9 +1446,8 @@ Public Class FrmPhotoPIC
             'データ数Max999件の制限があるため連番処理を
             'アラビア数字と英数字のコンビネーションにする（3598枚用）
 
-            Dim TestInt As Integer
-            Dim TestStr1 As String = ""
-            Dim TestStr As String = ""
+            Dim LetterCode As Integer
+            Dim NewFileName As String = ""
             Dim MyFName As String = ""
             ' Rows are renumbered in table order, not in the filtered or sorted grid order. Num,
             ' Serial and the prefix become 1..n following dTable_Photo.Rows.
@@ -1460,25 +1459,23 @@ Public Class FrmPhotoPIC
                 ' it and the new prefix goes in front; a shorter or empty name leaves the prefix
                 ' alone.
                 If i + 1 < 1000 Then
-                    TestStr1 = MyFName
-                    TestStr = Format(((i + 1)), "000") & Mid(MyFName, 4)
+                    NewFileName = Format(((i + 1)), "000") & Mid(MyFName, 4)
                 Else
                     ' Same encoding as SetFile. Row 1000 becomes "A00". Row 2150 becomes Chr(21 +
                     ' 55) = "L" and "50", giving "L50".
-                    TestInt = Fix((i + 1) / 100) + 55
-                    TestStr = Chr(TestInt) & Format(((i + 1)), "0000").Substring(2, 2)
-                    TestStr1 = MyFName
+                    LetterCode = Fix((i + 1) / 100) + 55
+                    NewFileName = Chr(LetterCode) & Format(((i + 1)), "0000").Substring(2, 2)
 
-                    TestStr = TestStr & Mid(MyFName, 4)
+                    NewFileName = NewFileName & Mid(MyFName, 4)
 
                 End If
 
                 ' The rename must run before FileNameE is overwritten. RenamePhotoFile needs the
                 ' old name to find both the file on disk and the drawing rows that point at it.
-                RenamePhotoFile(TestStr1, TestStr)
+                RenamePhotoFile(MyFName, NewFileName)
                 dTable_Photo.Rows(i).Item("Num") = i + 1
                 dTable_Photo.Rows(i).Item("Serial") = i + 1
-                dTable_Photo.Rows(i).Item("FileNameE") = TestStr
+                dTable_Photo.Rows(i).Item("FileNameE") = NewFileName
 
                 If dlgR.IsAborting Then
                     Exit For
@@ -2564,17 +2561,12 @@ Public Class FrmPhotoPIC
                                 Yoko += 1
 
                             Else
-                                Dim aaa As String = ""
-                                For n As Long = 0 To values(value).Length - 1
-                                    aaa = aaa & (values(value).Substring(n, 1))
-                                Next
-
                                 ' 隠し列以外であれば書き込む
                                 If col + Yoko <> 0 _
                                   And col + Yoko <> 3 _
                                   And col + Yoko <> 5 _
                                   And col + Yoko <> Col_Daihyo Then
-                                    dgv.Item(col + Yoko, row + line).Value = aaa
+                                    dgv.Item(col + Yoko, row + line).Value = values(value)
                                 End If
 
                                 Yoko += 1

@@ -19,14 +19,14 @@ Public Class FrmPhotoPicErrDlg
 
         '待機ダイアログの設定
         Dim waitDlg As New WaitDialog
-        Dim ProgrssMax As Integer
+        Dim ProgressMax As Integer
 
         waitDlg.Owner = Me
         waitDlg.MainMsg = "処理中"
         waitDlg.SubMsg = "データ整合処理中……"
 
-        ProgrssMax = FrmPhotoPicErr.MyTableErr.Rows.Count
-        waitDlg.ProgressMax = ProgrssMax
+        ProgressMax = FrmPhotoPicErr.MyTableErr.Rows.Count
+        waitDlg.ProgressMax = ProgressMax
         waitDlg.ProgressMin = 0
         waitDlg.ProgressStep = 1
         waitDlg.ProgressValue = 0
@@ -60,9 +60,9 @@ Public Class FrmPhotoPicErrDlg
                 Exit For
             End If
             ' Skips the percentage on an empty table, where it would divide by zero.
-            If ProgrssMax = 0 Then
+            If ProgressMax = 0 Then
             Else
-                waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgrssMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgrssMax) & " 件）"
+                waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgressMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgressMax) & " 件）"
             End If
             ' Lets the wait dialog repaint and register an abort.
             System.Windows.Forms.Application.DoEvents()
@@ -117,7 +117,7 @@ Public Class FrmPhotoPicErrDlg
             waitDlg.SubMsg = "処理を中断しました。"
         Else
             waitDlg.SubMsg = "処理を完了しました。"
-            waitDlg.ProgressMsg = "100%　（" & CStr(ProgrssMax) & " / " & CStr(ProgrssMax) & " 件）"
+            waitDlg.ProgressMsg = "100%　（" & CStr(ProgressMax) & " / " & CStr(ProgressMax) & " 件）"
         End If
 
         System.Windows.Forms.Application.DoEvents()
@@ -205,11 +205,11 @@ Public Class FrmPhotoPicErrDlg
             Dim OldFileName As String = ""
             Dim NewFileName As String = ""
 
-            Dim ProgrssMax As Integer = sortTargetTable.Rows.Count
+            Dim ProgressMax As Integer = sortTargetTable.Rows.Count
             waitDlg.Owner = MyParentFrm
             waitDlg.MainMsg = "処理中"
             waitDlg.SubMsg = "データセット中……"
-            waitDlg.ProgressMax = ProgrssMax
+            waitDlg.ProgressMax = ProgressMax
             waitDlg.ProgressMin = 0
             waitDlg.ProgressStep = 1
             waitDlg.ProgressValue = 0
@@ -287,8 +287,8 @@ Public Class FrmPhotoPicErrDlg
                     Exit For
                 End If
 
-                If ProgrssMax <> 0 Then
-                    waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgrssMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgrssMax) & " 件）"
+                If ProgressMax <> 0 Then
+                    waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgressMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgressMax) & " 件）"
                 End If
 
                 System.Windows.Forms.Application.DoEvents()
@@ -299,7 +299,7 @@ Public Class FrmPhotoPicErrDlg
                 waitDlg.SubMsg = "処理を中断しました。"
             Else
                 waitDlg.SubMsg = "処理を完了しました。"
-                waitDlg.ProgressMsg = "100%　（" & CStr(ProgrssMax) & " / " & CStr(ProgrssMax) & " 件）"
+                waitDlg.ProgressMsg = "100%　（" & CStr(ProgressMax) & " / " & CStr(ProgressMax) & " 件）"
             End If
 
             System.Windows.Forms.Application.DoEvents()

@@ -397,8 +397,8 @@ Public Class FrmPhotoPicImport
     Private Function ImportData() As Boolean
         ImportData = True
         Dim fname As String
-        Dim DEST_FOLDER_PIC As String = ""
-        Dim DEST_FOLDER_DRA As String = ""
+        Dim SRC_FOLDER_PIC As String = ""
+        Dim SRC_FOLDER_DRA As String = ""
         Dim SRC_FILE As String = ""
         Dim DEST_FILE As String = ""
 
@@ -407,14 +407,12 @@ Public Class FrmPhotoPicImport
         'Xmlファイルがあるフォルダと一致
         If DataGridView1.Rows.Count < 1 Then Exit Function
 
-        ' Despite the variable names, these folders beside the XML file are where the files are
-        ' read from.
         If MODE_Solnera = True Then
-            DEST_FOLDER_PIC = IO.Path.GetDirectoryName(fname) + "\写真ファイル\"
-            DEST_FOLDER_DRA = IO.Path.GetDirectoryName(fname) + "\参考図ファイル\"
+            SRC_FOLDER_PIC = IO.Path.GetDirectoryName(fname) + "\写真ファイル\"
+            SRC_FOLDER_DRA = IO.Path.GetDirectoryName(fname) + "\参考図ファイル\"
         ElseIf MODE_CALS = True Then
-            DEST_FOLDER_PIC = IO.Path.GetDirectoryName(fname) + "\PIC\"
-            DEST_FOLDER_DRA = IO.Path.GetDirectoryName(fname) + "\DRA\"
+            SRC_FOLDER_PIC = IO.Path.GetDirectoryName(fname) + "\PIC\"
+            SRC_FOLDER_DRA = IO.Path.GetDirectoryName(fname) + "\DRA\"
         End If
 
         'プログレスアクション
@@ -510,7 +508,7 @@ Public Class FrmPhotoPicImport
                     dRowDest("Daihyo") = False
                 End If
                 '転送元
-                SRC_FILE = DEST_FOLDER_PIC & dRowSrc("FileNameE")
+                SRC_FILE = SRC_FOLDER_PIC & dRowSrc("FileNameE")
                 '転送先
                 DEST_FILE = GetFolderPath(SubFolder.PHOTO_PIC) + "\" & dRowDest("FileNameE")
 
@@ -519,7 +517,7 @@ Public Class FrmPhotoPicImport
                     ' Names are taken from the XML, so a name whose resolved path leaves either
                     ' folder (e.g. through "..\") is not copied.
                     If IO.File.Exists(SRC_FILE) = True _
-                        AndAlso IsInFolder(DEST_FOLDER_PIC, SRC_FILE) _
+                        AndAlso IsInFolder(SRC_FOLDER_PIC, SRC_FILE) _
                         AndAlso IsInFolder(GetFolderPath(SubFolder.PHOTO_PIC), DEST_FILE) Then
                         IO.File.Copy(SRC_FILE, DEST_FILE, True)
                         '書き込み許可をセット
@@ -544,12 +542,12 @@ Public Class FrmPhotoPicImport
                         dRowDestSanko("SankouFNameJ") = dRowSrcSanko("SankouFNameJ")
                         dRowDestSanko("SankouTitle") = dRowSrcSanko("SankouTitle")
 
-                        SRCPATH_DRA = DEST_FOLDER_DRA & dRowSrcSanko("SankouFNameE")
+                        SRCPATH_DRA = SRC_FOLDER_DRA & dRowSrcSanko("SankouFNameE")
                         DESTPATH_DRA = GetFolderPath(SubFolder.PHOTO_DRA) + "\" & dRowDestSanko("SankouFNameE")
                         '上書き
                         If SRCPATH_DRA <> DESTPATH_DRA Then
                             If IO.File.Exists(SRCPATH_DRA) = True _
-                                AndAlso IsInFolder(DEST_FOLDER_DRA, SRCPATH_DRA) _
+                                AndAlso IsInFolder(SRC_FOLDER_DRA, SRCPATH_DRA) _
                                 AndAlso IsInFolder(GetFolderPath(SubFolder.PHOTO_DRA), DESTPATH_DRA) Then
                                 IO.File.Copy(SRCPATH_DRA, DESTPATH_DRA, True)
                                 '書き込み許可をセット

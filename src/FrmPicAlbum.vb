@@ -414,48 +414,48 @@ Public Class FrmPicAlbum
     ''' dTable_Photo.
     ''' </summary>
     Private Sub CmdInf1_Click(sender As Object, e As EventArgs) Handles CmdInf6.Click, CmdInf5.Click, CmdInf4.Click, CmdInf3.Click, CmdInf2.Click, CmdInf1.Click
-        Dim MyDaTa As DataGridView = DataGridView1
+        Dim MyDataGrid As DataGridView = DataGridView1
         Dim MyRow As Integer
 
         Select Case DirectCast(sender, Control).Name
             Case "CmdInf1"
                 If PicMain1.Image IsNot Nothing Then
-                    MyDaTa = DataGridView1
+                    MyDataGrid = DataGridView1
                     MyRow = TableRow(1)
                 Else
                     Exit Sub
                 End If
             Case "CmdInf2"
                 If PicMain2.Image IsNot Nothing Then
-                    MyDaTa = DataGridView2
+                    MyDataGrid = DataGridView2
                     MyRow = TableRow(2)
                 Else
                     Exit Sub
                 End If
             Case "CmdInf3"
                 If PicMain3.Image IsNot Nothing Then
-                    MyDaTa = DataGridView3
+                    MyDataGrid = DataGridView3
                     MyRow = TableRow(3)
                 Else
                     Exit Sub
                 End If
             Case "CmdInf4"
                 If PicMain4.Image IsNot Nothing Then
-                    MyDaTa = DataGridView4
+                    MyDataGrid = DataGridView4
                     MyRow = TableRow(4)
                 Else
                     Exit Sub
                 End If
             Case "CmdInf5"
                 If PicMain5.Image IsNot Nothing Then
-                    MyDaTa = DataGridView5
+                    MyDataGrid = DataGridView5
                     MyRow = TableRow(5)
                 Else
                     Exit Sub
                 End If
             Case "CmdInf6"
                 If PicMain6.Image IsNot Nothing Then
-                    MyDaTa = DataGridView6
+                    MyDataGrid = DataGridView6
                     MyRow = TableRow(6)
                 Else
                     Exit Sub
@@ -463,15 +463,15 @@ Public Class FrmPicAlbum
         End Select
         ' Grid rows 1 to 9 must keep the order SetTableIndex fills them in; changes stay in
         ' dTable_Photo until it is saved elsewhere.
-        dTable_Photo.Rows(MyRow)("FileNameJ") = MyDaTa.Item(1, 1).Value '日本語名
-        dTable_Photo.Rows(MyRow)("Daibunrui") = MyDaTa.Item(1, 2).Value '大分類
-        dTable_Photo.Rows(MyRow)("ShaKubun") = MyDaTa.Item(1, 3).Value '写真区分
-        dTable_Photo.Rows(MyRow)("KoShu") = MyDaTa.Item(1, 4).Value '工種
-        dTable_Photo.Rows(MyRow)("Shubetu") = MyDaTa.Item(1, 5).Value '種別
-        dTable_Photo.Rows(MyRow)("Saibetu") = MyDaTa.Item(1, 6).Value '細別
-        dTable_Photo.Rows(MyRow)("ShaTitle") = MyDaTa.Item(1, 7).Value 'shatilte = 撮影対象物
-        dTable_Photo.Rows(MyRow)("Date") = MyDaTa.Item(1, 8).Value '撮影年月日
-        dTable_Photo.Rows(MyRow)("Daihyo") = MyDaTa.Item(1, 9).Value '代表写真
+        dTable_Photo.Rows(MyRow)("FileNameJ") = MyDataGrid.Item(1, 1).Value '日本語名
+        dTable_Photo.Rows(MyRow)("Daibunrui") = MyDataGrid.Item(1, 2).Value '大分類
+        dTable_Photo.Rows(MyRow)("ShaKubun") = MyDataGrid.Item(1, 3).Value '写真区分
+        dTable_Photo.Rows(MyRow)("KoShu") = MyDataGrid.Item(1, 4).Value '工種
+        dTable_Photo.Rows(MyRow)("Shubetu") = MyDataGrid.Item(1, 5).Value '種別
+        dTable_Photo.Rows(MyRow)("Saibetu") = MyDataGrid.Item(1, 6).Value '細別
+        dTable_Photo.Rows(MyRow)("ShaTitle") = MyDataGrid.Item(1, 7).Value 'shatilte = 撮影対象物
+        dTable_Photo.Rows(MyRow)("Date") = MyDataGrid.Item(1, 8).Value '撮影年月日
+        dTable_Photo.Rows(MyRow)("Daihyo") = MyDataGrid.Item(1, 9).Value '代表写真
 
 
     End Sub

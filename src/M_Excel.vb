@@ -70,8 +70,8 @@ Module M_Excel
         Dim oSheetI As Object = Nothing
         Dim oSheetO As Object = Nothing
 
-        Dim TemplePath As String
-        TemplePath = My.Application.Info.DirectoryPath.ToString + "\Template_Album.xlt"
+        Dim TemplatePath As String
+        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_Album.xlt"
 
         '日付型へ変換用
         Dim work As Date
@@ -129,7 +129,7 @@ Module M_Excel
 
             Try
                 'テンプレートより新規Bookを登録
-                oBook = oExcel.Workbooks.Add(TemplePath)
+                oBook = oExcel.Workbooks.Add(TemplatePath)
 
                 Try
                     oBook.Worksheets(1).Select()
@@ -547,8 +547,8 @@ Module M_Excel
         '日付型へ変換用
         Dim work As Date
 
-        Dim TemplePath As String
-        TemplePath = My.Application.Info.DirectoryPath.ToString + "\Template_CDLabel.xlt"
+        Dim TemplatePath As String
+        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_CDLabel.xlt"
 
         '和暦セット用
         Dim c As New System.Globalization.CultureInfo("ja-JP", True)
@@ -591,7 +591,7 @@ Module M_Excel
 
             Try
                 'テンプレートより新規Bookを登録
-                oBook = oExcel.Workbooks.Add(TemplePath)
+                oBook = oExcel.Workbooks.Add(TemplatePath)
 
                 Try
                     oSheetI = oBook.Worksheets(1)
@@ -643,8 +643,8 @@ Module M_Excel
         Dim oBook As Object = Nothing
         Dim oSheetI As Object = Nothing
 
-        Dim TemplePath As String
-        TemplePath = My.Application.Info.DirectoryPath.ToString + "\Template_Nouhin.xlt"
+        Dim TemplatePath As String
+        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_Nouhin.xlt"
 
 
         '和暦セット用
@@ -676,7 +676,7 @@ Module M_Excel
 
             Try
                 'テンプレートより新規Bookを登録
-                oBook = oExcel.Workbooks.Add(TemplePath)
+                oBook = oExcel.Workbooks.Add(TemplatePath)
 
                 Try
                     oSheetI = oBook.Worksheets(1)
@@ -720,8 +720,8 @@ Module M_Excel
         Dim oRange As Object = Nothing
         Dim Borders As Object = Nothing
 
-        Dim TemplePath As String
-        TemplePath = My.Application.Info.DirectoryPath.ToString + "\Template_DataCheck.xlt"
+        Dim TemplatePath As String
+        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_DataCheck.xlt"
 
 
         '和暦セット用
@@ -754,7 +754,7 @@ Module M_Excel
 
             Try
                 'テンプレートより新規Bookを登録
-                oBook = oExcel.Workbooks.Add(TemplePath)
+                oBook = oExcel.Workbooks.Add(TemplatePath)
 
                 Try
                     oSheetI = oBook.Worksheets(1)
