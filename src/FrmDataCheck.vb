@@ -642,7 +642,7 @@ Public Class FrmDataCheck
                 MyCode = "DX102"
                 MyMsg = "契約番号は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Keiyaku_No.ToString) <> 10 Then
+            ElseIf LenB(Keiyaku_No) <> 10 Then
                 MyCode = "DX101"
                 MyMsg = "契約番号は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -659,7 +659,7 @@ Public Class FrmDataCheck
                 MyCode = "DX112"
                 MyMsg = "業務名称に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Name.ToString) >= 254 + 1 Then
+            ElseIf LenB(Gyomu_Name) >= 254 + 1 Then
                 MyCode = "DX111"
                 MyMsg = "業務名称は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -676,7 +676,7 @@ Public Class FrmDataCheck
                 MyCode = "DX122"
                 MyMsg = "住所に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Jusho.ToString) >= 254 + 1 Then
+            ElseIf LenB(Jusho) >= 254 + 1 Then
                 MyCode = "DX121"
                 MyMsg = "住所は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -692,7 +692,7 @@ Public Class FrmDataCheck
                 MyCode = "DX132"
                 MyMsg = "履行期間-着手は半角数字、「-」で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Start_Date.ToString) <> 10 Then
+            ElseIf LenB(Start_Date) <> 10 Then
                 MyCode = "DX131"
                 MyMsg = "履行期間-着手は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -708,7 +708,7 @@ Public Class FrmDataCheck
                 MyCode = "DX142"
                 MyMsg = "履行期間-完了は半角数字、「-」で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(End_Date.ToString) <> 10 Then
+            ElseIf LenB(End_Date) <> 10 Then
                 MyCode = "DX141"
                 MyMsg = "履行期間-完了は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -726,7 +726,7 @@ Public Class FrmDataCheck
                 MyCode = "DX302"
                 MyMsg = "西側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Longitude) >= 8 + 1 Then
                 MyCode = "DX301"
                 MyMsg = "西側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -742,7 +742,7 @@ Public Class FrmDataCheck
                 MyCode = "DX312"
                 MyMsg = "東側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Longitude) >= 8 + 1 Then
                 MyCode = "DX311"
                 MyMsg = "東側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -758,7 +758,7 @@ Public Class FrmDataCheck
                 MyCode = "DX322"
                 MyMsg = "北側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Latitude) >= 8 + 1 Then
                 MyCode = "DX321"
                 MyMsg = "北側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -774,7 +774,7 @@ Public Class FrmDataCheck
                 MyCode = "DX332"
                 MyMsg = "南側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Latitude) >= 8 + 1 Then
                 MyCode = "DX331"
                 MyMsg = "南側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -788,7 +788,7 @@ Public Class FrmDataCheck
                 MyCode = "DX402"
                 MyMsg = "施設名称に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Kasetsu.ToString) >= 254 + 1 Then
+            ElseIf LenB(Gyomu_Kasetsu) >= 254 + 1 Then
                 MyCode = "DX401"
                 MyMsg = "施設名称は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -805,7 +805,7 @@ Public Class FrmDataCheck
                 MyCode = "DX502"
                 MyMsg = "発注部署名に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Buka_Name.ToString) >= 255 Then
+            ElseIf LenB(Buka_Name) >= 255 Then
                 MyCode = "DX501"
                 MyMsg = "発注部署名は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -822,7 +822,7 @@ Public Class FrmDataCheck
                 MyCode = "DX602"
                 MyMsg = "受注者名に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Contractor.ToString) >= 255 Then
+            ElseIf LenB(Contractor) >= 255 Then
                 MyCode = "DX601"
                 MyMsg = "受注者名は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -840,7 +840,7 @@ Public Class FrmDataCheck
                 MyCode = "DX702"
                 MyMsg = "主な業務の内容は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(First_Date.ToString) <> 1 Then
+            ElseIf LenB(First_Date) <> 1 Then
                 MyCode = "DX701"
                 MyMsg = "主な業務の内容は1文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -857,7 +857,7 @@ Public Class FrmDataCheck
                 MyCode = "DX712"
                 MyMsg = "業務分野コードは半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Class.ToString) <> 7 Then
+            ElseIf LenB(Gyomu_Class) <> 7 Then
                 MyCode = "DX711"
                 MyMsg = "業務分野コードは7文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -873,7 +873,7 @@ Public Class FrmDataCheck
                 MyCode = "DX722"
                 MyMsg = "業務概要に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Detail.ToString) >= 600 + 1 Then
+            ElseIf LenB(Gyomu_Detail) >= 600 + 1 Then
                 MyCode = "DX721"
                 MyMsg = "業務概要は600文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -889,7 +889,7 @@ Public Class FrmDataCheck
                 MyCode = "DX802"
                 MyMsg = "事業種別は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Jigyo_Shubetsu.ToString) <> 1 Then
+            ElseIf LenB(Jigyo_Shubetsu) <> 1 Then
                 MyCode = "DX801"
                 MyMsg = "事業種別は1文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -907,7 +907,7 @@ Public Class FrmDataCheck
                     MyCode = "DX902"
                     MyMsg = "数値１は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(1).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(1)) >= 16 + 1 Then
                     MyCode = "DX901"
                     MyMsg = "業務管理XMLの任意項目―数値1は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -920,7 +920,7 @@ Public Class FrmDataCheck
                     MyCode = "DX912"
                     MyMsg = "数値２は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(2).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(2)) >= 16 + 1 Then
                     MyCode = "DX911"
                     MyMsg = "業務管理XMLの任意項目―数値2は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -933,7 +933,7 @@ Public Class FrmDataCheck
                     MyCode = "DX922"
                     MyMsg = "数値３は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(3).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(3)) >= 16 + 1 Then
                     MyCode = "DX921"
                     MyMsg = "業務管理XMLの任意項目―数値3は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -946,7 +946,7 @@ Public Class FrmDataCheck
                     MyCode = "DX932"
                     MyMsg = "数値４は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(4).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(4)) >= 16 + 1 Then
                     MyCode = "DX931"
                     MyMsg = "業務管理XMLの任意項目―数値4は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -959,7 +959,7 @@ Public Class FrmDataCheck
                     MyCode = "DX942"
                     MyMsg = "数値５は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(5).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(5)) >= 16 + 1 Then
                     MyCode = "DX941"
                     MyMsg = "業務管理XMLの任意項目―数値5は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -972,7 +972,7 @@ Public Class FrmDataCheck
                     MyCode = "DX952"
                     MyMsg = "数値６は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(6).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(6)) >= 16 + 1 Then
                     MyCode = "DX951"
                     MyMsg = "業務管理XMLの任意項目―数値6は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -985,7 +985,7 @@ Public Class FrmDataCheck
                     MyCode = "DX962"
                     MyMsg = "数値７は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(7).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(7)) >= 16 + 1 Then
                     MyCode = "DX961"
                     MyMsg = "業務管理XMLの任意項目―数値7は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -998,7 +998,7 @@ Public Class FrmDataCheck
                     MyCode = "DX972"
                     MyMsg = "数値８は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(8).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(8)) >= 16 + 1 Then
                     MyCode = "DX971"
                     MyMsg = "業務管理XMLの任意項目―数値8は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1011,7 +1011,7 @@ Public Class FrmDataCheck
                     MyCode = "DX982"
                     MyMsg = "数値９は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(9).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(9)) >= 16 + 1 Then
                     MyCode = "DX981"
                     MyMsg = "業務管理XMLの任意項目―数値9は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1024,7 +1024,7 @@ Public Class FrmDataCheck
                     MyCode = "DX992"
                     MyMsg = "数値10は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(10).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(10)) >= 16 + 1 Then
                     MyCode = "DX991"
                     MyMsg = "業務管理XMLの任意項目―数値10は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1042,7 +1042,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA02"
                 MyMsg = "文字列Ａに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(1).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(1)) >= 255 Then
                 MyCode = "DXA01"
                 MyMsg = "業務管理XMLの任意項目―文字列Aは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1053,7 +1053,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA12"
                 MyMsg = "文字列Ｂに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(2).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(2)) >= 255 Then
                 MyCode = "DXA11"
                 MyMsg = "業務管理XMLの任意項目―文字列Bは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1064,7 +1064,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA22"
                 MyMsg = "文字列Ｃに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(3).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(3)) >= 255 Then
                 MyCode = "DXA21"
                 MyMsg = "業務管理XMLの任意項目―文字列Cは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1075,7 +1075,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA32"
                 MyMsg = "文字列Ｄに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(4).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(4)) >= 255 Then
                 MyCode = "DXA31"
                 MyMsg = "業務管理XMLの任意項目―文字列Dは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1086,7 +1086,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA42"
                 MyMsg = "文字列Ｅに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(5).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(5)) >= 255 Then
                 MyCode = "DXA41"
                 MyMsg = "業務管理XMLの任意項目―文字列Eは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1097,7 +1097,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA52"
                 MyMsg = "文字列Ｆに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(6).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(6)) >= 255 Then
                 MyCode = "DXA51"
                 MyMsg = "業務管理XMLの任意項目―文字列Fは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1108,7 +1108,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA62"
                 MyMsg = "文字列Ｇに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(7).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(7)) >= 255 Then
                 MyCode = "DXA61"
                 MyMsg = "業務管理XMLの任意項目―文字列Gは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1119,7 +1119,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA72"
                 MyMsg = "文字列Ｈに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(8).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(8)) >= 255 Then
                 MyCode = "DXA71"
                 MyMsg = "業務管理XMLの任意項目―文字列Hは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1130,7 +1130,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA82"
                 MyMsg = "文字列Ｉに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(9).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(9)) >= 255 Then
                 MyCode = "DXA81"
                 MyMsg = "業務管理XMLの任意項目―文字列Iは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1141,7 +1141,7 @@ Public Class FrmDataCheck
                 MyCode = "DXA92"
                 MyMsg = "文字列Ｊに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(10).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(10)) >= 255 Then
                 MyCode = "DXA91"
                 MyMsg = "業務管理XMLの任意項目―文字列Jは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1155,7 +1155,7 @@ Public Class FrmDataCheck
                 MyCode = "DXB02"
                 MyMsg = "予備に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Yobi.ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Yobi) >= 255 Then
                 MyCode = "DXB01"
                 MyMsg = "業務管理XMLの任意項目―予備は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1186,7 +1186,7 @@ Public Class FrmDataCheck
                 MyCode = "CX102"
                 MyMsg = "発注年度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(First_Date.ToString) <> 4 Then
+            ElseIf LenB(First_Date) <> 4 Then
                 MyCode = "CX101"
                 MyMsg = "発注年度は4文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1206,7 +1206,7 @@ Public Class FrmDataCheck
                 MyCode = "CX112"
                 MyMsg = "契約番号は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Keiyaku_No.ToString) <> 10 Then
+            ElseIf LenB(Keiyaku_No) <> 10 Then
                 MyCode = "CX111"
                 MyMsg = "契約番号は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1222,7 +1222,7 @@ Public Class FrmDataCheck
                 MyCode = "CX122"
                 MyMsg = "工事名称に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Name.ToString) >= 255 Then
+            ElseIf LenB(Kouji_Name) >= 255 Then
                 MyCode = "CX121"
                 MyMsg = "工事名称は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1238,7 +1238,7 @@ Public Class FrmDataCheck
                 MyCode = "CX132"
                 MyMsg = "工事分野に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Class1.ToString) >= 20 + 1 Then
+            ElseIf LenB(Kouji_Class1) >= 20 + 1 Then
                 MyCode = "CX131"
                 MyMsg = "工事分野は20文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1254,7 +1254,7 @@ Public Class FrmDataCheck
                 MyCode = "CX142"
                 MyMsg = "工事業種に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Class2.ToString) >= 28 + 1 Then
+            ElseIf LenB(Kouji_Class2) >= 28 + 1 Then
                 MyCode = "CX141"
                 MyMsg = "工事業種は28文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1272,7 +1272,7 @@ Public Class FrmDataCheck
                 MyCode = "CX202"
                 MyMsg = "住所に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Jusho.ToString) >= 254 + 1 Then
+            ElseIf LenB(Jusho) >= 254 + 1 Then
                 MyCode = "CX201"
                 MyMsg = "住所は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1290,7 +1290,7 @@ Public Class FrmDataCheck
                 MyCode = "CX212"
                 MyMsg = "工期開始日は半角数字、「-」で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Start_Date.ToString) <> 10 Then
+            ElseIf LenB(Kouji_Start_Date) <> 10 Then
                 MyCode = "CX211"
                 MyMsg = "工期開始日は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1306,7 +1306,7 @@ Public Class FrmDataCheck
                 MyCode = "CX222"
                 MyMsg = "工期終了日は半角数字、「-」で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_End_Date.ToString) <> 10 Then
+            ElseIf LenB(Kouji_End_Date) <> 10 Then
                 MyCode = "CX221"
                 MyMsg = "工期終了日は10文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1323,7 +1323,7 @@ Public Class FrmDataCheck
                 MyCode = "CX232"
                 MyMsg = "工事内容に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Detail.ToString) >= 600 + 1 Then
+            ElseIf LenB(Gyomu_Detail) >= 600 + 1 Then
                 MyCode = "CX231"
                 MyMsg = "工事内容は600文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1339,7 +1339,7 @@ Public Class FrmDataCheck
                 MyCode = "CX402"
                 MyMsg = "西側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Longitude) >= 8 + 1 Then
                 MyCode = "CX401"
                 MyMsg = "西側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1355,7 +1355,7 @@ Public Class FrmDataCheck
                 MyCode = "CX412"
                 MyMsg = "東側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Longitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Longitude) >= 8 + 1 Then
                 MyCode = "CX411"
                 MyMsg = "東側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1371,7 +1371,7 @@ Public Class FrmDataCheck
                 MyCode = "CX422"
                 MyMsg = "北側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Startpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Startpos_Latitude) >= 8 + 1 Then
                 MyCode = "CX421"
                 MyMsg = "北側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1387,7 +1387,7 @@ Public Class FrmDataCheck
                 MyCode = "CX432"
                 MyMsg = "南側境界座標経度は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Endpos_Latitude.ToString) >= 8 + 1 Then
+            ElseIf LenB(Endpos_Latitude) >= 8 + 1 Then
                 MyCode = "CX431"
                 MyMsg = "南側境界座標経度は8文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1401,7 +1401,7 @@ Public Class FrmDataCheck
                 MyCode = "CX502"
                 MyMsg = "施設名称に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Kasetsu.ToString) >= 254 + 1 Then
+            ElseIf LenB(Kouji_Kasetsu) >= 254 + 1 Then
                 MyCode = "CX501"
                 MyMsg = "施設名称は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1417,7 +1417,7 @@ Public Class FrmDataCheck
                 MyCode = "CX602"
                 MyMsg = "発注部署名に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Buka_Name.ToString) >= 255 Then
+            ElseIf LenB(Buka_Name) >= 255 Then
                 MyCode = "CX601"
                 MyMsg = "発注部署名は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1434,7 +1434,7 @@ Public Class FrmDataCheck
                 MyCode = "CX702"
                 MyMsg = "請負者名に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Contractor.ToString) >= 255 Then
+            ElseIf LenB(Contractor) >= 255 Then
                 MyCode = "CX701"
                 MyMsg = "請負者名は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1451,7 +1451,7 @@ Public Class FrmDataCheck
                 MyCode = "CX802"
                 MyMsg = "事業種別は半角数字で入力してください。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Jigyo_Shubetsu.ToString) <> 1 Then
+            ElseIf LenB(Jigyo_Shubetsu) <> 1 Then
                 MyCode = "CX801"
                 MyMsg = "事業種別は1文字固定です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1468,7 +1468,7 @@ Public Class FrmDataCheck
                     MyCode = "CX902"
                     MyMsg = "数値１は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(1).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(1)) >= 16 + 1 Then
                     MyCode = "CX901"
                     MyMsg = "工事管理XMLの任意項目―数値1は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1481,7 +1481,7 @@ Public Class FrmDataCheck
                     MyCode = "CX912"
                     MyMsg = "数値２は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(2).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(2)) >= 16 + 1 Then
                     MyCode = "CX911"
                     MyMsg = "工事管理XMLの任意項目―数値2は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1494,7 +1494,7 @@ Public Class FrmDataCheck
                     MyCode = "CX922"
                     MyMsg = "数値３は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(3).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(3)) >= 16 + 1 Then
                     MyCode = "CX921"
                     MyMsg = "工事管理XMLの任意項目―数値3は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1507,7 +1507,7 @@ Public Class FrmDataCheck
                     MyCode = "CX932"
                     MyMsg = "数値４は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(4).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(4)) >= 16 + 1 Then
                     MyCode = "CX931"
                     MyMsg = "工事管理XMLの任意項目―数値4は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1520,7 +1520,7 @@ Public Class FrmDataCheck
                     MyCode = "CX942"
                     MyMsg = "数値５は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(5).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(5)) >= 16 + 1 Then
                     MyCode = "CX941"
                     MyMsg = "工事管理XMLの任意項目―数値5は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1533,7 +1533,7 @@ Public Class FrmDataCheck
                     MyCode = "CX952"
                     MyMsg = "数値６は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(6).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(6)) >= 16 + 1 Then
                     MyCode = "CX951"
                     MyMsg = "工事管理XMLの任意項目―数値6は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1546,7 +1546,7 @@ Public Class FrmDataCheck
                     MyCode = "CX962"
                     MyMsg = "数値７は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(7).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(7)) >= 16 + 1 Then
                     MyCode = "CX961"
                     MyMsg = "工事管理XMLの任意項目―数値7は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1559,7 +1559,7 @@ Public Class FrmDataCheck
                     MyCode = "CX972"
                     MyMsg = "数値８は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(8).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(8)) >= 16 + 1 Then
                     MyCode = "CX971"
                     MyMsg = "工事管理XMLの任意項目―数値8は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1572,7 +1572,7 @@ Public Class FrmDataCheck
                     MyCode = "CX982"
                     MyMsg = "数値９は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(9).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(9)) >= 16 + 1 Then
                     MyCode = "CX981"
                     MyMsg = "工事管理XMLの任意項目―数値9は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1585,7 +1585,7 @@ Public Class FrmDataCheck
                     MyCode = "CX992"
                     MyMsg = "数値10は半角数字で入力してください。"
                     DrawDataGridView(MyCode, MyMsg)
-                ElseIf LenB(Gyomu_Item(10).ToString) >= 16 + 1 Then
+                ElseIf LenB(Gyomu_Item(10)) >= 16 + 1 Then
                     MyCode = "CX991"
                     MyMsg = "工事管理XMLの任意項目―数値10は16文字以内です。"
                     DrawDataGridView(MyCode, MyMsg)
@@ -1600,7 +1600,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA02"
                 MyMsg = "文字列Ａに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(1).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(1)) >= 255 Then
                 MyCode = "CXA01"
                 MyMsg = "工事理XMLの任意項目―文字列Aは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1611,7 +1611,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA12"
                 MyMsg = "文字列Ｂに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(2).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(2)) >= 255 Then
                 MyCode = "CXA11"
                 MyMsg = "工事理XMLの任意項目―文字列Bは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1622,7 +1622,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA22"
                 MyMsg = "文字列Ｃに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(3).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(3)) >= 255 Then
                 MyCode = "CXA21"
                 MyMsg = "工事理XMLの任意項目―文字列Cは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1633,7 +1633,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA32"
                 MyMsg = "文字列Ｄに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(4).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(4)) >= 255 Then
                 MyCode = "CXA31"
                 MyMsg = "工事理XMLの任意項目―文字列Dは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1644,7 +1644,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA42"
                 MyMsg = "文字列Ｅに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(5).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(5)) >= 255 Then
                 MyCode = "CXA41"
                 MyMsg = "工事理XMLの任意項目―文字列Eは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1655,7 +1655,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA52"
                 MyMsg = "文字列Ｆに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(6).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(6)) >= 255 Then
                 MyCode = "CXA51"
                 MyMsg = "工事理XMLの任意項目―文字列Fは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1666,7 +1666,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA62"
                 MyMsg = "文字列Ｇに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(7).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(7)) >= 255 Then
                 MyCode = "CXA61"
                 MyMsg = "工事理XMLの任意項目―文字列Gは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1677,7 +1677,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA72"
                 MyMsg = "文字列Ｈに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(8).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(8)) >= 255 Then
                 MyCode = "CXA71"
                 MyMsg = "工事理XMLの任意項目―文字列Hは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1688,7 +1688,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA82"
                 MyMsg = "文字列Ｉに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(9).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(9)) >= 255 Then
                 MyCode = "CXA81"
                 MyMsg = "工事理XMLの任意項目―文字列Iは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1699,7 +1699,7 @@ Public Class FrmDataCheck
                 MyCode = "CXA92"
                 MyMsg = "文字列Ｊに禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Gyomu_Strings(10).ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Strings(10)) >= 255 Then
                 MyCode = "CXA91"
                 MyMsg = "工事理XMLの任意項目―文字列Jは254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
@@ -1713,7 +1713,7 @@ Public Class FrmDataCheck
                 MyMsg = "予備に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
                 Exit Sub
-            ElseIf LenB(Gyomu_Yobi.ToString) >= 255 Then
+            ElseIf LenB(Gyomu_Yobi) >= 255 Then
                 MyCode = "CXB01"
                 MyMsg = "工事理XMLの任意項目―予備は254文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)

@@ -243,7 +243,7 @@ Partial Public Class FrmMakeIndexXML
             ' The error is logged and shown but not rethrown, so the caller continues as if the
             ' index had been written.
             ErrorLog.WriteErrorLog(ex.ToString, Nothing)
-            MessageBox.Show(ex.Message.ToString & "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message & "エラーの詳細はLogフォルダに保存されました。", "エラー")
         Finally
             objXmlTxtWriter.Close()
         End Try
@@ -426,21 +426,21 @@ Partial Public Class FrmMakeIndexXML
         ' The result stays False on every early exit; only reaching the end sets True.
         IsInputRequired = False
         If True = M_IniInfo.IsDataNoCheck Then
-            If (True = M_IndexXML.MODE_Index_D) AndAlso (txtWorkName.Text.ToString.Length = 0 OrElse txtContractNumber.Text.ToString.Length = 0 OrElse txtOrderPost.Text.ToString.Length = 0) Then
+            If (True = M_IndexXML.MODE_Index_D) AndAlso (txtWorkName.Text.Length = 0 OrElse txtContractNumber.Text.Length = 0 OrElse txtOrderPost.Text.Length = 0) Then
                 Exit Function
             End If
-            If (True = M_IndexXML.MODE_Index_C) AndAlso (txtWorkNameC.Text.ToString.Length = 0 OrElse txtContractNumberC.Text.ToString.Length = 0 OrElse txtOrderPostC.Text.ToString.Length = 0) Then
+            If (True = M_IndexXML.MODE_Index_C) AndAlso (txtWorkNameC.Text.Length = 0 OrElse txtContractNumberC.Text.Length = 0 OrElse txtOrderPostC.Text.Length = 0) Then
                 Exit Function
             End If
         Else
-            If (True = M_IndexXML.MODE_Index_D) AndAlso (txtWorkName.Text.ToString.Length = 0 OrElse txtContractNumber.Text.ToString.Length = 0 OrElse txtAddress.Text.ToString.Length = 0 OrElse txtContents.Text.ToString.Length = 0 _
-                OrElse txtWest.Text.ToString.Length = 0 OrElse txtEast.Text.ToString.Length = 0 OrElse txtNorth.Text.ToString.Length = 0 OrElse txtSouth.Text.ToString.Length = 0 OrElse txtOrderPost.Text.ToString.Length = 0 OrElse txtCompanyName.Text.ToString.Length = 0 _
-                OrElse ComboDesignContents.Text.ToString.Length = 0 OrElse ComboDesignCode.Text.ToString.Length = 0 OrElse ComboJigyoShubetsu.Text.ToString.Length = 0) Then
+            If (True = M_IndexXML.MODE_Index_D) AndAlso (txtWorkName.Text.Length = 0 OrElse txtContractNumber.Text.Length = 0 OrElse txtAddress.Text.Length = 0 OrElse txtContents.Text.Length = 0 _
+                OrElse txtWest.Text.Length = 0 OrElse txtEast.Text.Length = 0 OrElse txtNorth.Text.Length = 0 OrElse txtSouth.Text.Length = 0 OrElse txtOrderPost.Text.Length = 0 OrElse txtCompanyName.Text.Length = 0 _
+                OrElse ComboDesignContents.Text.Length = 0 OrElse ComboDesignCode.Text.Length = 0 OrElse ComboJigyoShubetsu.Text.Length = 0) Then
                 Exit Function
             End If
-            If (True = M_IndexXML.MODE_Index_C) AndAlso (txtWorkNameC.Text.ToString.Length = 0 OrElse txtContractNumberC.Text.ToString.Length = 0 OrElse txtOrderYear.Text.ToString.Length = 0 OrElse txtAddressC.Text.ToString.Length = 0 OrElse txtContentsC.Text.ToString.Length = 0 _
-               OrElse txtWestC.Text.ToString.Length = 0 OrElse txtEastC.Text.ToString.Length = 0 OrElse txtNorthC.Text.ToString.Length = 0 OrElse txtSouthC.Text.ToString.Length = 0 OrElse txtOrderPostC.Text.ToString.Length = 0 OrElse txtCompanyNameC.Text.ToString.Length = 0 _
-               OrElse ComboFieldC.Text.ToString.Length = 0 OrElse ComboKindC.Text.ToString.Length = 0 OrElse ComboJigyoShubetsuC.Text.ToString.Length = 0) Then
+            If (True = M_IndexXML.MODE_Index_C) AndAlso (txtWorkNameC.Text.Length = 0 OrElse txtContractNumberC.Text.Length = 0 OrElse txtOrderYear.Text.Length = 0 OrElse txtAddressC.Text.Length = 0 OrElse txtContentsC.Text.Length = 0 _
+               OrElse txtWestC.Text.Length = 0 OrElse txtEastC.Text.Length = 0 OrElse txtNorthC.Text.Length = 0 OrElse txtSouthC.Text.Length = 0 OrElse txtOrderPostC.Text.Length = 0 OrElse txtCompanyNameC.Text.Length = 0 _
+               OrElse ComboFieldC.Text.Length = 0 OrElse ComboKindC.Text.Length = 0 OrElse ComboJigyoShubetsuC.Text.Length = 0) Then
                 Exit Function
             End If
         End If

@@ -960,7 +960,7 @@ Partial Public Class FrmMakeIndexXML
             ' the save failed.
             ErrorLog.WriteErrorLog(ex.ToString(), Nothing)
             '   残念！エラーが発生しました。ま〜ショウ・ガナイ・ナ〜♪
-            MessageBox.Show(ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         Finally
             ' This runs on both success and failure, so the file handle is always released, even
             ' when Save was never reached.

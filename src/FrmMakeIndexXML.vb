@@ -244,7 +244,7 @@ Partial Public Class FrmMakeIndexXML
     ''' </summary>
     Private Sub Init_MODE_NEW()
 
-        Dim appF As String = My.Application.Info.DirectoryPath.ToString
+        Dim appF As String = My.Application.Info.DirectoryPath
         Dim xmlFile As String = ""
 
         If (M_IndexXML.MODE_Index_D) Then

@@ -85,7 +85,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
 
     End Sub
@@ -488,7 +488,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
 
     End Sub
@@ -941,7 +941,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
             Me.Activate()
             dlgR.Close()
             Me.Enabled = True
@@ -1069,7 +1069,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
 
     End Sub
@@ -1097,8 +1097,8 @@ Public Class FrmPhotoPIC
 
             '追加機能のメニューが使用不可であればドロップ処理を行わない(画像の並び替え状態か、コピーモードの時)
             If cmdFileAdd.Enabled = False Then
-                MessageBox.Show("並び替え表示時には、ファイルを追加できません。" & Chr(13) & Chr(10) & _
-                                "「写真管理」ボタンを押して絞り込み表示を解除してから" & Chr(13) & Chr(10) & _
+                MessageBox.Show("並び替え表示時には、ファイルを追加できません。" & vbCrLf & _
+                                "「写真管理」ボタンを押して絞り込み表示を解除してから" & vbCrLf & _
                                 "ファイルを追加してください。", "ファイルの登録", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
                 Exit Sub
             End If
@@ -1175,7 +1175,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
 
 
@@ -1237,7 +1237,7 @@ Public Class FrmPhotoPIC
 
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
     End Sub
 
@@ -1423,7 +1423,7 @@ Public Class FrmPhotoPIC
             End With
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
     End Function
 
@@ -1507,7 +1507,7 @@ Public Class FrmPhotoPIC
             DataGridView1.ScrollBars = ScrollBars.Both
         Catch exp As Exception
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
             dlgR.Close()
             Me.Enabled = True
         End Try
@@ -2398,11 +2398,11 @@ Public Class FrmPhotoPIC
         Catch exp As NullReferenceException
             Console.WriteLine(exp.Message)
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         Catch exp As Exception
             Console.WriteLine(exp.Message)
             ErrorLog.WriteErrorLog(exp.ToString, Nothing)
-            MessageBox.Show(exp.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(exp.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
         End Try
 
     End Sub

@@ -62,7 +62,7 @@ Public Class FrmPhotoPicErrDlg
             ' Skips the percentage on an empty table, where it would divide by zero.
             If ProgressMax = 0 Then
             Else
-                waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgressMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgressMax) & " 件）"
+                waitDlg.ProgressMsg = CInt(i * 100 / ProgressMax).ToString & "%　（" & i.ToString & " / " & ProgressMax & " 件）"
             End If
             ' Lets the wait dialog repaint and register an abort.
             System.Windows.Forms.Application.DoEvents()
@@ -117,7 +117,7 @@ Public Class FrmPhotoPicErrDlg
             waitDlg.SubMsg = "処理を中断しました。"
         Else
             waitDlg.SubMsg = "処理を完了しました。"
-            waitDlg.ProgressMsg = "100%　（" & CStr(ProgressMax) & " / " & CStr(ProgressMax) & " 件）"
+            waitDlg.ProgressMsg = "100%　（" & ProgressMax & " / " & ProgressMax & " 件）"
         End If
 
         System.Windows.Forms.Application.DoEvents()
@@ -288,7 +288,7 @@ Public Class FrmPhotoPicErrDlg
                 End If
 
                 If ProgressMax <> 0 Then
-                    waitDlg.ProgressMsg = CInt(CDbl(i * 100) / CDbl(ProgressMax)).ToString & "%　（" & i.ToString & " / " & CStr(ProgressMax) & " 件）"
+                    waitDlg.ProgressMsg = CInt(i * 100 / ProgressMax).ToString & "%　（" & i.ToString & " / " & ProgressMax & " 件）"
                 End If
 
                 System.Windows.Forms.Application.DoEvents()
@@ -299,7 +299,7 @@ Public Class FrmPhotoPicErrDlg
                 waitDlg.SubMsg = "処理を中断しました。"
             Else
                 waitDlg.SubMsg = "処理を完了しました。"
-                waitDlg.ProgressMsg = "100%　（" & CStr(ProgressMax) & " / " & CStr(ProgressMax) & " 件）"
+                waitDlg.ProgressMsg = "100%　（" & ProgressMax & " / " & ProgressMax & " 件）"
             End If
 
             System.Windows.Forms.Application.DoEvents()
@@ -312,7 +312,7 @@ Public Class FrmPhotoPicErrDlg
             MyParentFrm.Enabled = True
         Catch ex As Exception
             ErrorLog.WriteErrorLog(ex.ToString, Nothing)
-            MessageBox.Show(ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
             waitDlg.Close()
             MyParentFrm.Enabled = True
         End Try

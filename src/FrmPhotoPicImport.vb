@@ -589,7 +589,7 @@ Public Class FrmPhotoPicImport
         Catch Ex As Exception
             'エラーが発生したときの処理
             ErrorLog.WriteErrorLog(Ex.ToString, Nothing)
-            MessageBox.Show(Ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(Ex.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
             dialogProg.Close()
             Me.Enabled = True
             ImportData = False

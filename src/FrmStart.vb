@@ -162,7 +162,7 @@ Public Class FrmStart
             Dim strIndexFilePath As String
 
             ' Compares the folder path as an exact string with the program folder.
-            If System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName) = My.Application.Info.DirectoryPath.ToString Then
+            If System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName) = My.Application.Info.DirectoryPath Then
                 MessageBox.Show("実行プログラムのフォルダを作業フォルダにすることは出来ません。" _
                                 , "ファイルの指定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub

@@ -71,7 +71,7 @@ Module M_Excel
         Dim oSheetO As Object = Nothing
 
         Dim TemplatePath As String
-        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_Album.xlt"
+        TemplatePath = My.Application.Info.DirectoryPath + "\Template_Album.xlt"
 
         '日付型へ変換用
         Dim work As Date
@@ -548,7 +548,7 @@ Module M_Excel
         Dim work As Date
 
         Dim TemplatePath As String
-        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_CDLabel.xlt"
+        TemplatePath = My.Application.Info.DirectoryPath + "\Template_CDLabel.xlt"
 
         '和暦セット用
         Dim c As New System.Globalization.CultureInfo("ja-JP", True)
@@ -644,7 +644,7 @@ Module M_Excel
         Dim oSheetI As Object = Nothing
 
         Dim TemplatePath As String
-        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_Nouhin.xlt"
+        TemplatePath = My.Application.Info.DirectoryPath + "\Template_Nouhin.xlt"
 
 
         '和暦セット用
@@ -721,7 +721,7 @@ Module M_Excel
         Dim Borders As Object = Nothing
 
         Dim TemplatePath As String
-        TemplatePath = My.Application.Info.DirectoryPath.ToString + "\Template_DataCheck.xlt"
+        TemplatePath = My.Application.Info.DirectoryPath + "\Template_DataCheck.xlt"
 
 
         '和暦セット用

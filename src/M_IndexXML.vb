@@ -16,7 +16,7 @@ Module M_IndexXML
 
         Catch ex As Exception
             ErrorLog.WriteErrorLog(ex.ToString(), Nothing)
-            MessageBox.Show(ex.Message.ToString & "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message & "エラーの詳細はLogフォルダに保存されました。", "エラー")
             ' Failures are logged and shown, not rethrown, so the caller cannot tell the load
             ' failed.
             Return

@@ -5,7 +5,7 @@ Module M_IniInfo
     Private Const RECENT_FILE_NUM As Integer = 5
     Public Function GetDefaultFolder() As String
         Dim defFolder As String = GetINIValue("DefaultFolder", "Folder", GetAppIniFilePath())
-        Dim appFolder As String = My.Application.Info.DirectoryPath.ToString + "\Data"
+        Dim appFolder As String = My.Application.Info.DirectoryPath + "\Data"
         If defFolder = "" Then
             ' iniにデフォルトフォルダの指定がない場合、[アプリケーション\data]フォルダをデフォルトフォルダに設定する。（フォルダがない場合は作成する）
             If Not System.IO.Directory.Exists(appFolder) Then

@@ -11,7 +11,7 @@ Module M_OutPut
         fol = fso.GetFolder(MyFolder)                     'フォルダの場所を抽出する
 
         'ファイルサイズを小数点を含んで四捨五入する
-        Dim FileSizeNumber As Double = fol.Size.ToString  'ファイルサイズの数を取得
+        Dim FileSizeNumber As Double = fol.Size  'ファイルサイズの数を取得
         Select Case FileSizeNumber
             Case 0 To 1024 '0～1024
                 Return "1 KB"

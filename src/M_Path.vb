@@ -162,11 +162,11 @@ Public Module M_Path
     End Function
 
     Public Function GetAppIniFilePath() As String
-        Return My.Application.Info.DirectoryPath.ToString + "\FenleDex.ini"
+        Return My.Application.Info.DirectoryPath + "\FenleDex.ini"
     End Function
 
     Public Function GetAppTrashFolderPath() As String
-        Return My.Application.Info.DirectoryPath.ToString + "\ゴミ箱"
+        Return My.Application.Info.DirectoryPath + "\ゴミ箱"
     End Function
 
     Public Function GetAppBackupFolderPath() As String
@@ -174,7 +174,7 @@ Public Module M_Path
     End Function
 
     Public Function GetAppDtdFilePath() As String
-        Return My.Application.Info.DirectoryPath.ToString + "\" + GetDtdFileName()
+        Return My.Application.Info.DirectoryPath + "\" + GetDtdFileName()
     End Function
 
     Public Function GetRealDtdFilePath() As String

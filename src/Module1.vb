@@ -829,7 +829,7 @@ Module Module1
             MyParentFrm.Enabled = True
         Catch ex As Exception
             ErrorLog.WriteErrorLog(ex.ToString, Nothing)
-            MessageBox.Show(ex.Message.ToString + "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message + "エラーの詳細はLogフォルダに保存されました。", "エラー")
             myWaitDialogForm.Close()
             MyParentFrm.Enabled = True
         End Try
@@ -919,7 +919,7 @@ Module Module1
             Directory.CreateDirectory(GetAppBackupFolderPath)
         Catch ex As Exception
             ErrorLog.WriteErrorLog(ex.ToString, Nothing)
-            MessageBox.Show(ex.Message.ToString & "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message & "エラーの詳細はLogフォルダに保存されました。", "エラー")
             MessageBox.Show("成果品フォルダの読み込みに失敗したため、終了します。", "エラー")
             If (IS_MODE_COPY) Then
                 If Directory.Exists(GetTempFolderPath(SubFolder.ROOT)) Then
@@ -1008,7 +1008,7 @@ Module Module1
             Exit Function
         Catch ex As Exception
             ErrorLog.WriteErrorLog(ex.ToString, Nothing)
-            MessageBox.Show(ex.Message.ToString & "エラーの詳細はLogフォルダに保存されました。", "エラー")
+            MessageBox.Show(ex.Message & "エラーの詳細はLogフォルダに保存されました。", "エラー")
             ' A failure before step 2 has moved nothing yet, so nothing is restored.
             Select Case backupStep
                 Case 2, 3, 4
