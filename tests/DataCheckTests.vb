@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The data check (J27) with its result sheet, and the disc split (J28).
+''' The data check with its result sheet, and the disc split.
 ''' </summary>
 Public Class DataCheckTests
 

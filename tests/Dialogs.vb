@@ -1,5 +1,5 @@
 ''' <summary>
-''' Answers the dialogs that a job opens, as a user would click them: each message box, folder or
+''' Answers the dialogs that the program opens, as a user would click them: each message box, folder or
 ''' file dialog in turn gets the next answer (OK once the answers run out), and its text is kept.
 ''' An answer that is a path is typed into a file dialog's name box and opened.
 ''' Forms of the program's own that open modally go to OnAppDialog. When the main window opens, OnMainWindow runs in it; the window is then closed as 初期画面

@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The drawing screen (J18): add, raster list, move, delete with renumbering, edit checks, the
+''' The drawing screen: add, raster list, move, delete with renumbering, edit checks, the
 ''' consistency check and 図面管理.xml.
 ''' </summary>
 Public Class DrawingTests

@@ -1,8 +1,7 @@
 Imports System.Drawing
 
 ''' <summary>
-''' The main window's navigation (J10, J15) and the folder screens (J16, J17), with the file checks
-''' they rest on.
+''' The main window's navigation and the folder screens, with the file checks they rest on.
 ''' </summary>
 Public Class FolderTests
     Private Shared ReadOnly OnColor As Color = Color.FromArgb(240, 192, 96)

@@ -1,8 +1,8 @@
 Imports System.Text
 
 ''' <summary>
-''' The index jobs: new 業務管理 (J2) and 工事管理 (J3), open from the recent list (J5), edit and save
-''' (J11), and the rules they rest on.
+''' The index: new 業務管理 and 工事管理, open from the recent list, edit and save, and the rules
+''' they rest on.
 ''' </summary>
 Public Class IndexTests
     Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")
@@ -115,7 +115,7 @@ Public Class IndexTests
         Assert.False(File.Exists(folder & "/業務管理.xml"))
     End Sub
 
-    ''' <summary>Double-clicks the current recent file on the start screen, as J5 does, answering with the dialogs given.</summary>
+    ''' <summary>Double-clicks the current recent file on the start screen, answering with the dialogs given.</summary>
     Private Shared Sub DoubleClickRecentFile(ByVal dialogs As Dialogs)
         Using dialogs
             GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).

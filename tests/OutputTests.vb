@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The outputs to Excel (J25, J29, J30), read from what the Excel stand-in prints.
+''' The outputs to Excel, read from what the Excel stand-in prints.
 ''' </summary>
 Public Class OutputTests
 

@@ -1,7 +1,7 @@
 Imports System.Text
 
 ''' <summary>
-''' The photo screen (J19, J21, J22, J24) and the numbering it rests on.
+''' The photo screen and the numbering it rests on.
 ''' </summary>
 Public Class PhotoTests
     Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start screen (J1) and its history clear (J6), through FenleDex.ini and the INI stand-in.
+''' The start screen and its history clear, through FenleDex.ini and the INI stand-in.
 ''' </summary>
 Public Class StartTests
 
