@@ -140,8 +140,6 @@ Public MustInherit Class FrmCommonFolder
     ByVal e As System.Windows.Forms.DragEventArgs) _
     Handles DataGridView1.DragDrop
 
-        Dim S_MySourcePath As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
-
         '複数のファイルがドロップされた時に順次アップする
         Dim files As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
 

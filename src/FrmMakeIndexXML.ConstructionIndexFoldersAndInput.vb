@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 Imports System.Xml
 Partial Public Class FrmMakeIndexXML
     Inherits System.Windows.Forms.Form

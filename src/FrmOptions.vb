@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 Public Class FrmOptions
 
     Private Sub FrmOptions_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load

@@ -1,19 +1,14 @@
 Option Explicit On
 
-Imports System
 Imports System.ComponentModel
-Imports System.Data
 Imports System.IO
-Imports System.Drawing
 Imports System.Text
-Imports System.Linq
 Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 Imports System.Xml
 Imports System.Media
 Imports System.Threading
 Imports System.Windows
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' Photo index form. Keeps dTable_Photo, dTable_Sanko and the files in the photo and drawing

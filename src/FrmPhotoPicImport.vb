@@ -150,7 +150,6 @@ Public Class FrmPhotoPicImport
 
         'ノードリストを順次取得し、dTable_Photoに入れていく
         Dim xmlElement1 = CType(xmlDoc.DocumentElement, Xml.XmlElement)
-        Dim xmlElement2 = CType(xmlDoc.DocumentElement, Xml.XmlElement)
         Dim flg_overFlow As Boolean
         flg_overFlow = False
         ' GetElementsByTagName matches at any depth, so a nested element with this name also

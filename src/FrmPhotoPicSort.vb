@@ -246,8 +246,6 @@ Public Class FrmPhotoPicSort
         Array.Sort(selectedRowCountList)
         Array.Reverse(selectedRowCountList)
 
-        Dim fix As Boolean = False
-
         For i = 0 To selectedRowCountList.Length - 1
 
             'ドラッグ元と先が異なる場合
@@ -379,9 +377,6 @@ Public Class FrmPhotoPicSort
 
             Dim point As Point = grid.PointToClient(New Point(e.X, e.Y))
             point.X = 1
-
-            'ここは不要か
-            Dim hittest As DataGridView.HitTestInfo = grid.HitTest(point.X, point.Y)
 
             Dim dropPoint As Point = DataGridView1.PointToClient(New Point(e.X, e.Y))
             Dim hitRowIndex As Object = DataGridView1.HitTest(dropPoint.X, dropPoint.Y).RowIndex

@@ -295,7 +295,6 @@ Public Class FrmPicAlbum
         Me.Close()
     End Sub
     Private Sub PicMain_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PicMain1.Paint, PicMain2.Paint, PicMain3.Paint, PicMain4.Paint, PicMain5.Paint, PicMain6.Paint
-        Dim PicGraphics As Graphics = e.Graphics
         Dim PrtFont As Object
 
         PrtFont = New System.Drawing.Font("MS ゴシック", 10)

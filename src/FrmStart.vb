@@ -84,8 +84,6 @@ Public Class FrmStart
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
 
-        Dim filePath As String = M_Path.GetAppIniFilePath
-
         Dim msgRet As DialogResult = MessageBox.Show("最近使ったファイルの履歴をクリアしますか？", "履歴のクリア", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         If msgRet = Windows.Forms.DialogResult.Yes Then
             With DataGridView1

@@ -3,8 +3,6 @@ Imports System.Runtime.InteropServices.Marshal
 
 Module M_Excel
 
-    Private l_xlsApp As Object
-
     Private Function GetBook() As Object
         Return GetExcel().Workbooks.Add
     End Function
@@ -560,8 +558,6 @@ Module M_Excel
         Dim Keiyaku_No As String = ""
         Dim Gyo_Name As String = ""
         Dim Kousi_End As String = ""
-        Dim Order_Date As String = Now.ToString("yyyy/MM/dd HH:mm")
-
         Dim Order_Name As String = ""
         Dim Contractor_Name As String = ""
 

@@ -1,7 +1,5 @@
 Option Explicit On
 
-Imports System.Collections.Generic
-Imports System.Data
 Imports System.Drawing.Imaging
 Imports System.IO
 Imports System.Runtime.InteropServices
