@@ -486,8 +486,8 @@ Public Class FrmDataCheck
         Dim Startpos_Latitude As String         '北側境界座標緯度
         Dim Endpos_Latitude As String           '南側境界座標緯度
         Dim Kouji_Name As String                '工事名称
-        Dim Kouji_Class1 As String              '工事分野
-        Dim Kouji_Class2 As String              '工事業種
+        Dim Kouji_Field As String               '工事分野
+        Dim Kouji_Kind As String                '工事業種
         Dim Kouji_Start_Date As String          '工期開始日
         Dim Kouji_End_Date As String            '工期終了日
         Dim First_Date As String                '契約年度
@@ -1229,32 +1229,32 @@ Public Class FrmDataCheck
             End If
 
             '工事分野
-            Kouji_Class1 = Root?.GetElementsByTagName("工事分野").Item(0)?.InnerText & ""
-            If Kouji_Class1.Length = 0 Then
+            Kouji_Field = Root?.GetElementsByTagName("工事分野").Item(0)?.InnerText & ""
+            If Kouji_Field.Length = 0 Then
                 MyCode = "CX130"
                 MyMsg = "工事分野が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf CheckKinsoku(Kouji_Class1) = False Then
+            ElseIf CheckKinsoku(Kouji_Field) = False Then
                 MyCode = "CX132"
                 MyMsg = "工事分野に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Class1) >= 20 + 1 Then
+            ElseIf LenB(Kouji_Field) >= 20 + 1 Then
                 MyCode = "CX131"
                 MyMsg = "工事分野は20文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)
             End If
 
             '工事業種
-            Kouji_Class2 = Root?.GetElementsByTagName("工事業種").Item(0)?.InnerText & ""
-            If Kouji_Class2.Length = 0 Then
+            Kouji_Kind = Root?.GetElementsByTagName("工事業種").Item(0)?.InnerText & ""
+            If Kouji_Kind.Length = 0 Then
                 MyCode = "CX140"
                 MyMsg = "工事業種が入力されていません。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf CheckKinsoku(Kouji_Class2) = False Then
+            ElseIf CheckKinsoku(Kouji_Kind) = False Then
                 MyCode = "CX142"
                 MyMsg = "工事業種に禁止文字が含まれています。"
                 DrawDataGridView(MyCode, MyMsg)
-            ElseIf LenB(Kouji_Class2) >= 28 + 1 Then
+            ElseIf LenB(Kouji_Kind) >= 28 + 1 Then
                 MyCode = "CX141"
                 MyMsg = "工事業種は28文字以内です。"
                 DrawDataGridView(MyCode, MyMsg)

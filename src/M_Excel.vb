@@ -251,17 +251,17 @@ Module M_Excel
                                                 oSheetA.cells(wkAMRow, 3).Value = row.Item("ShaKubun")
 
                                                 wkAMRow = wkAMRow + 1
-                                                setMargeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "工種")
-                                                setMargeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("KoShu"))
+                                                setMergeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "工種")
+                                                setMergeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("KoShu"))
                                                 wkAMRow = wkAMRow + 2
-                                                setMargeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "種別")
-                                                setMargeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("Shubetu"))
+                                                setMergeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "種別")
+                                                setMergeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("Shubetu"))
                                                 wkAMRow = wkAMRow + 2
-                                                setMargeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "細別")
-                                                setMargeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("Saibetu"))
+                                                setMergeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "細別")
+                                                setMergeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("Saibetu"))
                                                 wkAMRow = wkAMRow + 2
-                                                setMargeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "タイトル")
-                                                setMargeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("ShaTitle"))
+                                                setMergeRange(oSheetA, wkAMRow, 2, wkAMRow + 1, 2, "タイトル")
+                                                setMergeRange(oSheetA, wkAMRow, 3, wkAMRow + 1, 3, row.Item("ShaTitle"))
                                                 wkAMRow = wkAMRow + 2
 
                                                 oSheetA.cells(wkAMRow, 2).Value = "撮影年月日"
@@ -441,7 +441,7 @@ Module M_Excel
     ''' Merges the rectangle from (row1, col1) to (row2, col2), writes str into it and aligns it to
     ''' the top. Every range it obtains is released before returning.
     ''' </summary>
-    Private Sub setMargeRange(ByRef xlsheets As Object, ByVal row1 As Integer, ByVal col1 As Integer, _
+    Private Sub setMergeRange(ByRef xlsheets As Object, ByVal row1 As Integer, ByVal col1 As Integer, _
                             ByVal row2 As Integer, ByVal col2 As Integer, _
                                         ByVal str As Object)
 
