@@ -33,7 +33,6 @@ Public MustInherit Class FrmCommonFolder
 
     Private Sub SetData()
         Dim SubFolder As SubFolder = GetSubFolder()
-        Dim DataGridView1 As DataGridView = Me.DataGridView1
         With DataGridView1
             ' A missing folder just leaves the grid empty. GetFiles lists only the top level and
             ' skips subfolders.
@@ -49,7 +48,6 @@ Public MustInherit Class FrmCommonFolder
     End Sub
 
     Private Sub DesignDataGridView()
-        Dim DataGridView1 As DataGridView = Me.DataGridView1
 
         Dim DGV_Button1 As New DataGridViewButtonColumn
         Dim DGV_Button2 As New DataGridViewButtonColumn
@@ -116,7 +114,6 @@ Public MustInherit Class FrmCommonFolder
     End Sub
 
     Private Sub SetFile(ByVal MyFullPath As String)
-        Dim DataGridView1 As DataGridView = Me.DataGridView1
         ' RowCount - 1 is the new row only because AllowUserToAddRows is False. Otherwise the last
         ' row would be the empty new-row placeholder.
         DataGridView1.Rows.Add(1)
@@ -208,14 +205,14 @@ Public MustInherit Class FrmCommonFolder
 
         ' Example: C:\a\b.txt gives <subfolder>\b.txt. A same-named file there is overwritten.
         destFilePath = destFolderpath & "\" & New System.IO.FileInfo(CStr(srcFilePath)).Name
-        Dim fileInfo As System.IO.DirectoryInfo
-        fileInfo = System.IO.Directory.GetParent(destFilePath)
+        Dim destFolderInfo As System.IO.DirectoryInfo
+        destFolderInfo = System.IO.Directory.GetParent(destFilePath)
 
         ' When the source is already the destination file, nothing is copied.
         If (srcFilePath <> destFilePath) Then
             ' This creates the subfolder on the first add if it does not exist yet.
-            If fileInfo.Exists = False Then
-                System.IO.Directory.CreateDirectory(fileInfo.FullName)
+            If destFolderInfo.Exists = False Then
+                System.IO.Directory.CreateDirectory(destFolderInfo.FullName)
             End If
             Try
                 System.IO.File.Copy(srcFilePath, destFilePath, True)
@@ -280,7 +277,6 @@ Public MustInherit Class FrmCommonFolder
 
     Private Sub RemoveFile(ByVal NowRow As Integer)
         Dim SubFolder As SubFolder = GetSubFolder()
-        Dim DataGridView1 As DataGridView = Me.DataGridView1
 
         Dim L_MyFilePath As String
 

@@ -218,9 +218,7 @@ Public MustInherit Class FrmCommonSubFolder
     ''' <remarks></remarks>
     Private Sub DataGridView1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DataGridView1.DragDrop
 
-        Dim file() As String
         Dim i As Integer
-        file = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
         Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
@@ -312,7 +310,7 @@ Public MustInherit Class FrmCommonSubFolder
         ' to a.txt in the data folder.
         Dim strFullPath As String = GetFolderPath(GetSubFolder()) + "\" + (New System.IO.FileInfo(srcFilePath).Name)
 
-        Dim srcInfo As System.IO.DirectoryInfo = System.IO.Directory.GetParent(strFullPath)
+        Dim destFolderInfo As System.IO.DirectoryInfo = System.IO.Directory.GetParent(strFullPath)
 
         ' When a file is dropped from the data folder itself, source and destination match and
         ' nothing is copied.
@@ -323,8 +321,8 @@ Public MustInherit Class FrmCommonSubFolder
             Try
 
                 ' The parent is the data folder, which is created if it does not exist.
-                If srcInfo.Exists = False Then
-                    System.IO.Directory.CreateDirectory(srcInfo.FullName)
+                If destFolderInfo.Exists = False Then
+                    System.IO.Directory.CreateDirectory(destFolderInfo.FullName)
                 End If
 
                 'ファイルのコピー
@@ -354,7 +352,7 @@ Public MustInherit Class FrmCommonSubFolder
         'コピー先フォルダのフルパスを取得
         Dim strFullPath As String = GetFolderPath(GetSubFolder()) + "\" + (New System.IO.DirectoryInfo(srcFilePath).Name)
 
-        Dim srcInfo As System.IO.DirectoryInfo = System.IO.Directory.GetParent(strFullPath)
+        Dim destFolderInfo As System.IO.DirectoryInfo = System.IO.Directory.GetParent(strFullPath)
 
         ' When a folder is dropped from the data folder itself, source and destination match and
         ' nothing is copied.
@@ -365,8 +363,8 @@ Public MustInherit Class FrmCommonSubFolder
             ' than inside it.
             Dim fso As New Scripting.FileSystemObjectClass
 
-            If srcInfo.Exists = False Then
-                System.IO.Directory.CreateDirectory(srcInfo.FullName)
+            If destFolderInfo.Exists = False Then
+                System.IO.Directory.CreateDirectory(destFolderInfo.FullName)
             End If
 
             'CopyFolder関数
