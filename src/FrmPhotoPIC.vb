@@ -266,10 +266,10 @@ Public Class FrmPhotoPIC
                 Exit Sub
             End If
 
-            Dim xmlDoc As Object = New System.Xml.XmlDocument
-            xmlDoc.Load(GetPhotoXMLPath())
-            ' xmlDoc is declared as Object, so member calls on it are resolved at run time.
-            MyNodeList = CType(xmlDoc.DocumentElement(), XmlElement).GetElementsByTagName("写真情報")
+            Dim xdoc_Photo As Object = New System.Xml.XmlDocument
+            xdoc_Photo.Load(GetPhotoXMLPath())
+            ' xdoc_Photo is declared as Object, so member calls on it are resolved at run time.
+            MyNodeList = CType(xdoc_Photo.DocumentElement(), XmlElement).GetElementsByTagName("写真情報")
 
             If MyNodeList.Count > 0 Then
                 Dim dlgR = New WaitDialog

@@ -142,14 +142,14 @@ Public Class FrmPhotoPicImport
             Exit Sub
         End If
 
-        Dim xmlDoc As Object = New Xml.XmlDocument()
+        Dim xdoc_Import As Object = New Xml.XmlDocument()
         ' With no resolver, the load does not fetch external DTDs or entities that the file refers
         ' to.
-        xmlDoc.XmlResolver = Nothing
-        xmlDoc.Load(fname)
+        xdoc_Import.XmlResolver = Nothing
+        xdoc_Import.Load(fname)
 
         'ノードリストを順次取得し、dTable_Photoに入れていく
-        Dim xmlElement1 = CType(xmlDoc.DocumentElement, Xml.XmlElement)
+        Dim xmlElement1 = CType(xdoc_Import.DocumentElement, Xml.XmlElement)
         Dim flg_overFlow As Boolean
         flg_overFlow = False
         ' GetElementsByTagName matches at any depth, so a nested element with this name also
