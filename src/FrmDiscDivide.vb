@@ -93,7 +93,7 @@ Public Class FrmDiscDivide
     Private Sub DiscDivide(ByVal DiscOption As String)
 
         Dim XMLFilePath As String
-        Dim DVDMaxSize As Double
+        Dim DiscMaxSize As Double
 
         Dim SourcePath As String
         Dim DestPath As String
@@ -109,7 +109,7 @@ Public Class FrmDiscDivide
         Dim DivideFolder As String
 
         DiscNumber = 1
-        DVDMaxSize = 0
+        DiscMaxSize = 0
         sumSize = 0
 
         XMLFilePath = ""
@@ -124,11 +124,11 @@ Public Class FrmDiscDivide
                 Case "CD"
                     ' 610 * 1024 * 1024 = 639,631,360 bytes, which still fits Integer and leaves
                     ' room under the 650MB label.
-                    DVDMaxSize = 610 * 1024 * 1024
+                    DiscMaxSize = 610 * 1024 * 1024
                 Case "DVD"
                     ' The 4.3 literal makes the product Double, about 4,617,089,843 bytes, so
                     ' there is no Integer overflow.
-                    DVDMaxSize = 4.3 * 1024 * 1024 * 1024
+                    DiscMaxSize = 4.3 * 1024 * 1024 * 1024
                 Case Else
 
             End Select
@@ -160,7 +160,7 @@ Public Class FrmDiscDivide
 
                 ' The file that overflows starts the new disc, so the running total restarts at
                 ' its own size.
-                If sumSize > DVDMaxSize Then
+                If sumSize > DiscMaxSize Then
                     DiscNumber += 1
                     DivideFolder = GetDivideFolder(DiscNumber)
 
