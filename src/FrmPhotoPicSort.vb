@@ -434,20 +434,20 @@ Public Class FrmPhotoPicSort
             If e.RowIndex >= 0 AndAlso .Columns(e.ColumnIndex).Name = "表示" Then
 
                 Dim myProcess As New Process()
-                Dim pas As String = ""
+                Dim MyPath As String = ""
 
                 ' A missing file does nothing. Win32Exception is raised when no application is
                 ' associated with the file type.
                 Try
 
                     'セルの値(パス)
-                    pas = M_Path.GetDelPhotoFolderPath(M_Path.SubFolder.PHOTO_PIC) & "\" & DataGridView1.Item(2, e.RowIndex).Value
+                    MyPath = M_Path.GetDelPhotoFolderPath(M_Path.SubFolder.PHOTO_PIC) & "\" & DataGridView1.Item(2, e.RowIndex).Value
 
                     'パスがあるならファイルを開く
-                    If File.Exists(pas) Then
+                    If File.Exists(MyPath) Then
 
                         ' myProcess のプロパティを設定
-                        SetOpenFile(myProcess.StartInfo, pas)
+                        SetOpenFile(myProcess.StartInfo, MyPath)
 
                         ' myProcess の処理開始
                         myProcess.Start()
