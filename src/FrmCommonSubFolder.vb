@@ -259,7 +259,7 @@ Public MustInherit Class FrmCommonSubFolder
     ''' <summary>
     ''' DragEnterイベントハンドラ
     ''' MyColumn1にドラッグされてきたとき、
-    ''' ドラッグされてきたものがファイルであればDropを許可する
+    ''' ドラッグされてきたものがファイルかフォルダであればDropを許可する
     ''' </summary>
     ''' <param name="sender">イベントを発生させたコントロール</param>
     ''' <param name="e">イベントのデータ</param>
@@ -270,16 +270,16 @@ Public MustInherit Class FrmCommonSubFolder
             'ドラッグされたすべてのファイル名を取得する
             Dim fileNames As String() = _
                 CType(e.Data.GetData(DataFormats.FileDrop), String())
-            'ファイル以外であればDropされないようにする
+            'ファイル・フォルダ以外であればDropされないようにする
             Dim i As Integer
             For i = 0 To fileNames.Length - 1
-                If System.IO.File.Exists(fileNames(i)) = False Then
-                    ' Leaving e.Effect unset refuses the drop when any path is not an existing
-                    ' file; DragOver keeps that refusal.
+                If System.IO.File.Exists(fileNames(i)) = False AndAlso System.IO.Directory.Exists(fileNames(i)) = False Then
+                    ' Leaving e.Effect unset refuses the drop when any path is neither an existing
+                    ' file nor an existing folder; DragOver keeps that refusal.
                     Exit Sub
                 End If
             Next i
-            'ファイルのときはCopyとする
+            'ファイル・フォルダのときはCopyとする
             e.Effect = DragDropEffects.Copy
         End If
 

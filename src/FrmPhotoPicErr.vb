@@ -41,6 +41,8 @@ Public Class FrmPhotoPicErr
 
         With DataGridView1
 
+            ' Unbound first, so that the table bound at an earlier showing binds the new columns again.
+            .DataSource = Nothing
             .Columns.Clear()
 
             ' The grid stays hidden while columns are rebuilt and is shown again at the end.

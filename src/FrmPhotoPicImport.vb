@@ -353,6 +353,8 @@ Public Class FrmPhotoPicImport
         With DataGridView1
             ' Hidden while columns are rebuilt to avoid repainting each added column.
             .Visible = False
+            ' Unbound first, so that the table bound at an earlier load binds the new columns again.
+            .DataSource = Nothing
             .Columns.Clear()
             .RowHeadersVisible = False
             .ClipboardCopyMode = Windows.Forms.DataGridViewClipboardCopyMode.EnableWithoutHeaderText

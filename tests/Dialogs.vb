@@ -39,7 +39,15 @@ Friend Class Dialogs
                 Return
             ElseIf frm.Visible AndAlso frm.Modal AndAlso OnAppDialog IsNot Nothing AndAlso frm IsNot MDIParentForm AndAlso
                     frm.GetType().Assembly Is GetType(MDIParent).Assembly AndAlso Take(frm) Then
-                frm.BeginInvoke(New MethodInvoker(Sub() OnAppDialog(frm)))
+                ' A fault in its steps is kept and closes the form, so that the test fails instead of waiting on it.
+                frm.BeginInvoke(New MethodInvoker(Sub()
+                                                      Try
+                                                          OnAppDialog(frm)
+                                                      Catch ex As Exception
+                                                          Messages.Add(ex.Message)
+                                                          frm.Close()
+                                                      End Try
+                                                  End Sub))
                 Return
             End If
         Next

@@ -84,11 +84,12 @@ Public Class DrawingTests
             File.Delete(folder & "/図面/002b.pdf")
             File.WriteAllText(folder & "/図面/stray.pdf", "")
             dialogs.OnAppDialog = Sub(err)
-                                      For Each row As DataRow In CType(err, FrmPhotoPicErr).MyTableErr.Rows
-                                          errors.Add(row("Serial") & ":" & row("FileNameJ"))
+                                      For Each row As DataGridViewRow In CType(err, FrmPhotoPicErr).DataGridView1.Rows
+                                          errors.Add(row.Cells(1).Value & ":" & row.Cells(2).Value)
                                       Next
                                       err.Close()
                                   End Sub
+            ' The error list is one form, shown again: its grid lists the second check too.
             For Each activation In {1, 2}
                 Activate(frm)
             Next

@@ -146,6 +146,7 @@ Public Class FolderTests
         Return args.Effect
     End Function
 
+    ''' <summary>Folders are offered as copies only where the subfolder form takes them (その他).</summary>
     <Fact>
     Public Sub DragsOfFilesAreCopiesAndOtherDragsAreRefused()
         Dim folder As String = OpenDirect("業務管理")
@@ -155,7 +156,7 @@ Public Class FolderTests
             Dim photos As FrmPhotoPIC = PhotoTests.OpenPhotos(folder)
             For Each grid In {report.DataGridView1, other.DataGridView1, drawing.DataGridView1, photos.DataGridView1, photos.DataGridView2}
                 Assert.Equal(DragDropEffects.Copy, DragEffect(grid, New DataObject(DataFormats.FileDrop, {file})))
-                Assert.Equal(DragDropEffects.None, DragEffect(grid, New DataObject(DataFormats.FileDrop, {file, Path.GetDirectoryName(file)})))
+                Assert.Equal(If(grid Is other.DataGridView1, DragDropEffects.Copy, DragDropEffects.None), DragEffect(grid, New DataObject(DataFormats.FileDrop, {file, Path.GetDirectoryName(file)})))
                 Assert.Equal(DragDropEffects.None, DragEffect(grid, New DataObject(DataFormats.Text, "a.pdf")))
             Next
             photos.Close()

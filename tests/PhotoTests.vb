@@ -217,7 +217,7 @@ Public Class PhotoTests
         Directory.CreateDirectory(Path.GetDirectoryName(other & "/" & xmlName))
         File.WriteAllText(other & "/" & xmlName, "<?xml version=""1.0"" encoding=""shift_jis""?><photodata><写真情報><写真ファイル情報><写真ファイル名>" & source &
             "</写真ファイル名></写真ファイル情報><撮影工種区分><写真-大分類>工事</写真-大分類><写真タイトル>一</写真タイトル></撮影工種区分></写真情報></photodata>", SJIS)
-        ' After the list is loaded, a pick of a file of another name is refused and leaves it as it was.
+        ' After the list is loaded, a pick of a file of another name is refused and leaves it as it was, and 実行 loads it again.
         File.WriteAllText(other & "/other.xml", "")
         Using dialogs As New Dialogs(other & "/" & xmlName, other & "/other.xml", DialogResult.OK)
             Dim frm As FrmPhotoPIC = OpenPhotos(folder)
@@ -227,6 +227,7 @@ Public Class PhotoTests
                                           .cmdOpen.PerformClick()
                                           .cmdLoad.PerformClick()
                                           .cmdOpen.PerformClick()
+                                          .cmdLoad.PerformClick()
                                           .cmdImport.PerformClick()
                                       End With
                                   End Sub
